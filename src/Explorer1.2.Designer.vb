@@ -1,0 +1,53 @@
+Partial Class Explorer1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents V_TabControl As System.Windows.Forms.TabControl
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents フォルダ削除 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents FoldersToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents コピー As System.Windows.Forms.ToolStripButton
+    Friend WithEvents V_TabClose As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CellMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents フォルダの追加ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents フォルダの再現ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 再現ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 新しいタブで開く As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents V_削除 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NoCellSMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents フォルダ追加1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TreeMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents 検索ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents このフォルダを検索ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 以下のフォルダを検索ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 新規タブ追加 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GridMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents 登録ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Splitter3 As System.Windows.Forms.Splitter
+    Friend WithEvents TreeView As System.Windows.Forms.TreeView
+    Friend WithEvents TabControl As System.Windows.Forms.TabControl
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Splitter5 As System.Windows.Forms.Splitter
+    Friend WithEvents V_TreeView As System.Windows.Forms.TreeView
+    Friend WithEvents Splitter4 As System.Windows.Forms.Splitter
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents ICO As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents 登録 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents 全て登録 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents V_上へ As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents 上へ As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ファイル一覧の表示 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents 再表示 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents V_再表示 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TabClose As System.Windows.Forms.ToolStripButton
+    Friend WithEvents V_TreeNodeImageList As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ファイルを含むフォルダを開く As System.Windows.Forms.ToolStripMenuItem
+End Class
