@@ -34,14 +34,14 @@ Partial Public Class Explorer1
             Dim home As String = i
             ' Makes the path relative to the copied root. For example, path "C:\data" and i
             ' "C:\data\x\y" give "x\y", which is walked as "x" then "y".
-            i = i.Replace(path & "\", "")
+            i = i.Replace(path & IO.Path.DirectorySeparatorChar, "")
 
             Dim curr As TreeNodeEx = addnode
             Dim C_check As Boolean
             ' Walks down one segment at a time and reuses an existing child with the same text.
             ' Only missing segments are created, so a folder made for an earlier path is not added
             ' twice.
-            For Each item As String In i.Split("\")
+            For Each item As String In i.Split(IO.Path.DirectorySeparatorChar)
                 C_check = True
                 For Each item2 As System.Windows.Forms.TreeNode In curr.Nodes
                     If item2.Text = item Then
@@ -308,7 +308,7 @@ Partial Public Class Explorer1
 #End Region
 
     '閉じる処理
-    Private Sub Explorer1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Explorer1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Call MainClass.Main()
 
     End Sub

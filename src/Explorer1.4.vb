@@ -194,13 +194,13 @@ Partial Public Class Explorer1
     End Sub
 #Region "Explorer_Control"
 
-    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
         Dim ver As New バージョンダイアログ
         ver.ShowDialog(Me)
         ver.Dispose()
     End Sub
     Public nodeclick As Boolean
-    Public ExpandNode As ArrayList
+    Public ExpandNode As New ArrayList
 
 
     Private Sub TreeView_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView.NodeMouseClick
@@ -394,7 +394,7 @@ Partial Public Class Explorer1
             Grid.SetColumnValue(i, 0, ICO.Images(3))
             ' The folder path and separators are removed to leave the name. For example,
             ' "C:\Data\Sub" under "C:\Data" gives "Sub".
-            Grid.SetColumnText(i, "FileName", s.Replace(FolderPath, "").Replace("\", ""))
+            Grid.SetColumnText(i, "FileName", s.Replace(FolderPath, "").Replace(IO.Path.DirectorySeparatorChar, ""))
             Grid.SetColumnText(i, "FilePath", s)
             Grid.SetColumnText(i, "FID", " - ")
             Grid.SetColumnText(i, "Size", " - ")
@@ -578,7 +578,7 @@ Partial Public Class Explorer1
         ' suffixes.
         nodeID = Create_ID() & index
         index += 1
-        ary = folderpath.Split("\")
+        ary = folderpath.Split(IO.Path.DirectorySeparatorChar)
         name = ary(ary.Length - 1)
         name = FolderReName(name, Node.Tag)
         Dim Query As String
@@ -606,7 +606,7 @@ Partial Public Class Explorer1
         ' with index 1 gives "X01".
         Dim nodeID = ParID & index
         list = IO.Directory.GetDirectories(folderpath, "*", IO.SearchOption.TopDirectoryOnly)
-        ary = folderpath.Split("\")
+        ary = folderpath.Split(IO.Path.DirectorySeparatorChar)
         name = ary(ary.Length - 1)
         ' Only the top folder goes through FolderReName. Subfolder names are stored as the file
         ' system gives them, under a parent that was just created.

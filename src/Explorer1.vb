@@ -24,15 +24,23 @@ Partial Public Class Explorer1
     'ConTextMenuStrip1
     Public CONclass() As ApplicationList
     'データ格納
-    Public Table As TableName
+    Public Table As New TableName
     Public V_nodeclick As Boolean
     Private TrNode As TreeNodeEx
     Private TrNodepath As String
     Private PTrnodepath As String
 
-    Public V_ExpandNode As ArrayList
+    Public V_ExpandNode As New ArrayList
 
-    Private Sub Explorer1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub New()
+        MyBase.New()
+
+        'この呼び出しは Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+    End Sub
+
+    Private Sub Explorer1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'タイトル名の初期化
         Me.Text = "Zenvalin"
 
@@ -54,6 +62,8 @@ Partial Public Class Explorer1
                 db = New DbAccess(dbpath)
                 db.Connect()
             Else
+                ' Nothing is loaded, so there is no layout to save on closing.
+                RemoveHandler Me.FormClosing, AddressOf Explorer1_FormClosing
                 Me.Close()
                 Exit Sub
             End If
@@ -225,7 +235,7 @@ Partial Public Class Explorer1
         Return MR
     End Function
 
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
 
         Me.Close()
 
@@ -248,7 +258,7 @@ Partial Public Class Explorer1
 
     End Sub
 
-    Private Sub FoldersToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FoldersToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FoldersToolStripMenuItem.Click
         Me.ToggleFoldersVisible()
     End Sub
 
@@ -260,7 +270,7 @@ Partial Public Class Explorer1
 
     End Sub
 
-    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsToolStripMenuItem.Click
         MainClass.Main()
     End Sub
 

@@ -4,29 +4,11 @@ Imports System.Xml.Serialization
 Partial Public Class Explorer1
     Inherits System.Windows.Forms.Form
 
-    Public load_flg As Boolean
-    Public db As DbAccess
-
-    Public CONclass() As ApplicationList
-    Public Table As TableName
     Public copyNode As Object
-    Public ExpandNode As ArrayList
 
     Public splitlocation As Integer
     Public split3X As Integer
 
-    Friend WithEvents SplitContainer As System.Windows.Forms.SplitContainer
-    Friend WithEvents V_TabControl As System.Windows.Forms.TabControl
-    Friend WithEvents GridMenuStrip As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents Splitter3 As System.Windows.Forms.Splitter
-    Friend WithEvents TreeView As System.Windows.Forms.TreeView
-    Friend WithEvents TabControl As System.Windows.Forms.TabControl
-    Friend WithEvents 登録 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents 全て登録 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ファイル一覧の表示 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TabClose As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ファイル一覧ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents 外部アプリで開く1 As System.Windows.Forms.ToolStripMenuItem
 
 
     ''' <summary>
@@ -240,7 +222,7 @@ Partial Public Class Explorer1
         ' An error is shown for each failing file, and the loop goes on to the next one.
         For Each d As LboxGridRow In grid.SelectedRows
             Try
-                Call SantaMarta.Tips.ShowFilePropertiesDialog.PropertiesDialog.Main(CStr(d.Cells("FilePath").Value))
+                Call GarraDor.Tips.ShowFilePropertiesDialog.PropertiesDialog.Main(CStr(d.Cells("FilePath").Value))
             Catch ex As Exception
                 'エラーが発生した場合はメッセージを表示する
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, _
@@ -305,7 +287,7 @@ Partial Public Class Explorer1
 
     End Sub
 
-    Private Sub SplitContainer_SplitterMoving(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterCancelEventArgs)
+    Private Sub SplitContainer_SplitterMoving(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainer.SplitterMoving
         ' Splitter events are ignored until loading or redisplay sets load_flg.
         If load_flg = False Then Exit Sub
 
@@ -324,7 +306,7 @@ Partial Public Class Explorer1
     End Sub
 
 
-    Private Sub SplitContainer_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+    Private Sub SplitContainer_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer.SplitterMoved
         If load_flg = False Then Exit Sub
 
         ' A move that still ends left of the limit snaps back to Splitter3's position.

@@ -1,4 +1,4 @@
-Partial Class ProgressForm
+Partial Class ProgressDialog
     Inherits System.Windows.Forms.Form
 
 
