@@ -525,9 +525,10 @@ Partial Public Class Explorer1
                 V_TreeView.Focus()
 
                 '   *****　変更によって移動する場合　*****
-                db.Connect()
                 '移動先ノードの取得
                 Dim node As TreeNodeEx = SelectNode(folname, V_TreeView)
+                ' Selecting the node lists it through db, which closes db, so db connects after.
+                db.Connect()
 
                 ' The node is looked up by the new path, so the tree is refreshed first. Each
                 ' descendant's FolderPath is then set to its node's FullPath.

@@ -325,7 +325,7 @@ Partial Public Class Explorer1
     ''' </summary>
     Private Function FolderReName(ByVal oldname As String, ByVal ParentsID As String) As String
 
-        Dim sql As String = "select *  from [FolderList]  where [ParentsFolder] = " & ss2(ParentsID) & " and [FolderName] = " & ss2(oldname)
+        Dim sql As String = "select *  from " & ss3(Table.Folder) & " where [ParentsFolder] = " & ss2(ParentsID) & " and [FolderName] = " & ss2(oldname)
 
         If db.QueryAndRead(sql) = False Then
             Return oldname

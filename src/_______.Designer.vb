@@ -213,7 +213,6 @@ Partial Class 外部アプリ一覧
         '削除
         '
         Me.削除.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.削除.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.削除.Location = New System.Drawing.Point(435, 244)
         Me.削除.Name = "削除"
         Me.削除.Size = New System.Drawing.Size(67, 21)

@@ -143,10 +143,14 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         ''' <summary>
-        ''' An unknown column throws, as it does through OLE DB.
+        ''' An unknown column throws, as it does through OLE DB; SQLite's reader gives -1.
         ''' </summary>
         Public Function GetOrdinal(ByVal name As String) As Integer
-            Return reader.GetOrdinal(name)
+            Dim i As Integer = reader.GetOrdinal(name)
+            If i < 0 Then
+                Throw New IndexOutOfRangeException(name)
+            End If
+            Return i
         End Function
 
         Public Function IsDBNull(ByVal i As Integer) As Boolean

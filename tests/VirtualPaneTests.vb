@@ -1,0 +1,195 @@
+Imports System.IO
+
+''' <summary>
+''' Jobs 6, 7, 8 and 9: drag and drop, browsing and editing virtual folders, copying them out.
+''' </summary>
+Public Class VirtualPaneTests
+
+    ''' <summary>
+    ''' Virtual folder F with subfolder S, and in F a file x.txt of root and a file that is gone.
+    ''' </summary>
+    Private Shared Sub MakeFolders(ByVal w As Explorer1, ByVal root As String)
+        Execute("insert into [FolderList] values ('F', '', 'F1', 'Zenvalin\F')",
+                "insert into [FolderList] values ('S', 'F1', 'S1', 'Zenvalin\F\S')",
+                "insert into [FileList] ([FileName], [FileAddress], [FolderID]) values ('x.txt', '" & root & "/x.txt', 'F1')",
+                "insert into [FileList] ([FileName], [FileAddress], [FolderID]) values ('y.txt', '" & root & "/y.txt', 'S1')",
+                "insert into [FileList] ([FileName], [FileAddress], [FolderID]) values ('gone.txt', '/nowhere/gone.txt', 'F1')")
+        w.V_再表示.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' A drag's event data with the pointer over node.
+    ''' </summary>
+    Private Shared Function DragOnto(ByVal node As TreeNode, ByVal data As DataObject) As DragEventArgs
+        Dim p As Point = node.TreeView.PointToScreen(New Point(node.Bounds.X + 2, node.Bounds.Y + 2))
+        Return New DragEventArgs(data, 0, p.X, p.Y, DragDropEffects.All, DragDropEffects.Copy)
+    End Function
+
+    <Fact>
+    Public Sub TreeClickListsSubfoldersThenFilesAndMarksMissingOnes()
+        WithWindow(Sub(w)
+                       MakeFolders(w, Scratch("x.txt"))
+                       Click(w, VNode(w, "Zenvalin\F"))
+                       Dim grid As lightbox.LboxGrid = RightGrid(w)
+                       Assert.Equal({"S", "x.txt", "gone.txt"}, Texts(grid, "FileName"))
+                       Assert.Equal({"<DIR>", ".txt", " - "}, Texts(grid, "Extention"))
+                       Assert.Equal(" ファイルが存在しない ", grid.GetColumnText(2, "UpDate"))
+                       Assert.Equal(Color.Red, grid.Rows(2).DefaultCellStyle.ForeColor)
+                       Assert.Equal(Color.Empty, grid.Rows(1).DefaultCellStyle.ForeColor)
+
+                       Raise(w, "V_Grid_CellDoubleClick", New DataGridViewCellEventArgs(1, 0), grid)
+                       Assert.Equal("S", w.V_TabControl.SelectedTab.Text)
+                       Assert.Equal({"y.txt"}, Texts(grid, "FileName"))
+                       w.V_上へ.PerformClick()
+                       Assert.Equal("F", w.V_TabControl.SelectedTab.Text)
+                       w.V_上へ.PerformClick()
+                       Assert.Equal({"F"}, Texts(grid, "FileName"))
+
+                       Click(w, VNode(w, "Zenvalin\F"))
+                       w.新しいタブで開く.PerformClick()
+                       Assert.Equal(2, w.V_TabControl.TabCount)
+                       Assert.Equal(3, RightGrid(w).GetRowCount)
+                       w.V_TabClose.PerformClick()
+                       w.V_TabClose.PerformClick()
+                       Assert.Equal(1, w.V_TabControl.TabCount)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DroppingRegistersFilesFoldersAndRealTreeNodes()
+        WithWindow(Sub(w)
+                       Dim root As String = Scratch("a.txt", "d/b.txt", "t/u/c.txt", "t/e.txt")
+                       Dim files As New DataObject(DataFormats.FileDrop, {Path.Combine(root, "a.txt"), Path.Combine(root, "d")})
+                       Raise(w, "lboxG_DragDrop", New DragEventArgs(files, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+                       Assert.Equal({"d", "a.txt"}, Texts(RightGrid(w), "FileName"))
+                       Assert.Equal({"b.txt"}, Column("select * from [FileList] where [FolderID] <> ''", "FileName"))
+
+                       Dim top As TreeNode = w.V_TreeView.Nodes(0)
+                       Dim plainFile As DragEventArgs = DragOnto(top, New DataObject(DataFormats.FileDrop, {Path.Combine(root, "a.txt")}))
+                       Raise(w, "V_TreeView_DragOver", plainFile, w.V_TreeView)
+                       Assert.Equal(DragDropEffects.None, plainFile.Effect)
+                       Dim folder As DragEventArgs = DragOnto(top, New DataObject(DataFormats.FileDrop, {Path.Combine(root, "t")}))
+                       Raise(w, "V_TreeView_DragOver", folder, w.V_TreeView)
+                       Assert.Equal(DragDropEffects.Copy, folder.Effect)
+                       NextSecond()
+                       Raise(w, "V_TreeView_DragDrop", folder, w.V_TreeView)
+                       Assert.Equal("Zenvalin\t\u", VNode(w, "Zenvalin\t\u").FullPath)
+
+                       NextSecond()
+                       Dim node As New DataObject(RealNode(w, root))
+                       Raise(w, "V_TreeView_DragDrop", DragOnto(w.V_TreeView.Nodes(0), node), w.V_TreeView)
+                       Dim name As String = Path.GetFileName(root)
+                       Assert.Equal({"Zenvalin\" & name & "\t\u"}, Column("select * from [FolderList] where [FolderName] = 'u' and [FolderPath] like '%" & name & "%'", "FolderPath"))
+                       Dim u As String = VNode(w, "Zenvalin\" & name & "\t\u").Tag.ToString
+                       Assert.Equal({"c.txt"}, Column("select * from [FileList] where [FolderID] = '" & u & "'", "FileName"))
+                       Assert.Equal(1, Column("select * from [FileList] where [FileName] = 'a.txt' and [FolderID] = '" & VNode(w, "Zenvalin\" & name).Tag.ToString & "'", "ID").Count)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AddingFoldersNumbersTheNewNames()
+        WithWindow(Sub(w)
+                       w.フォルダ追加1.PerformClick()
+                       NextSecond()
+                       w.フォルダの追加ToolStripMenuItem.PerformClick()
+                       Assert.Equal({"新規フォルダ", "新規フォルダ(2)"}, Column("select * from [FolderList] where [ParentsFolder] = '' order by [FolderName]", "FolderName"))
+                       Assert.Equal("Zenvalin\新規フォルダ(2)", VNode(w, "Zenvalin\新規フォルダ(2)").FullPath)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RenamingInTheListRefusesANameInUseAndRenamesTheFolderTree()
+        WithWindow(Sub(w)
+                       MakeFolders(w, Scratch("x.txt"))
+                       Execute("insert into [FolderList] values ('G', '', 'G1', 'Zenvalin\G')")
+                       w.V_再表示.PerformClick()
+                       Dim grid As lightbox.LboxGrid = RightGrid(w)
+                       Dim name As Integer = grid.Columns("FileName").Index
+                       Dim rename As Action(Of Integer, String) =
+                           Sub(row, text)
+                               Raise(w, "lboxG_CellBeginEdit", New DataGridViewCellCancelEventArgs(name, row), grid)
+                               grid.SetColumnText(row, "FileName", text)
+                               Raise(w, "lboxG_CellEndEdit", New DataGridViewCellEventArgs(name, row), grid)
+                           End Sub
+                       Dim said As List(Of String) = Dialogs(Sub() rename(1, "F"), Answer(DialogResult.OK))
+                       Assert.StartsWith("G の名前を変更できません。", said(0))
+                       Assert.Equal({"F", "G"}, Texts(grid, "FileName"))
+                       Assert.Equal({"G"}, Column("select * from [FolderList] where [FolderID] = 'G1'", "FolderName"))
+
+                       rename(0, "H")
+                       Assert.Equal({"Zenvalin\H"}, Column("select * from [FolderList] where [FolderID] = 'F1'", "FolderPath"))
+                       Assert.Equal({"Zenvalin\H\S"}, Column("select * from [FolderList] where [FolderID] = 'S1'", "FolderPath"))
+
+                       Click(w, VNode(w, "Zenvalin\H"))
+                       rename(1, "z.txt")
+                       Assert.Equal({"z.txt"}, Column("select * from [FileList] where [FileAddress] like '%x.txt'", "FileName"))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RenamingATreeNodeRefusesBlankAndSiblingNames()
+        WithWindow(Sub(w)
+                       MakeFolders(w, Scratch())
+                       Execute("insert into [FolderList] values ('G', '', 'G1', 'Zenvalin\G')")
+                       w.V_再表示.PerformClick()
+                       Dim rename As Action(Of String, String) =
+                           Sub(node, label)
+                               Click(w, VNode(w, node))
+                               w.ToolStripMenuItem2.PerformClick()
+                               w.V_TreeView.Controls.OfType(Of TextBox).Single.Text = label
+                               w.V_TreeView.SelectedNode.EndEdit(False)
+                           End Sub
+                       rename("Zenvalin\F", "  ")
+                       rename("Zenvalin\F", "G")
+                       Assert.Equal("F", VNode(w, "Zenvalin\F").Text)
+                       Assert.Equal({"F"}, Column("select * from [FolderList] where [FolderID] = 'F1'", "FolderName"))
+
+                       rename("Zenvalin\F", "K")
+                       Assert.Equal({"Zenvalin\K"}, Column("select * from [FolderList] where [FolderID] = 'F1'", "FolderPath"))
+                       Assert.Equal({"Zenvalin\K\S"}, Column("select * from [FolderList] where [FolderID] = 'S1'", "FolderPath"))
+                       Assert.Equal("S", VNode(w, "Zenvalin\K\S").Text)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAFolderTakesItsSubfoldersAndTheirFiles()
+        WithWindow(Sub(w)
+                       MakeFolders(w, Scratch())
+                       Execute("insert into [FolderList] values ('G', '', 'G1', 'Zenvalin\G')",
+                               "insert into [FileList] ([FileName], [FileAddress], [FolderID]) values ('r.txt', '/nowhere/r.txt', '')")
+                       w.V_再表示.PerformClick()
+                       SelectRows(RightGrid(w), "F", "r.txt")
+                       w.V_削除.PerformClick()
+                       Assert.Equal({"G"}, Texts(RightGrid(w), "FileName"))
+                       Assert.Equal({"G"}, Column("select * from [FolderList]", "FolderName"))
+                       Assert.Empty(Column("select * from [FileList]", "FileName"))
+
+                       Click(w, w.V_TreeView.Nodes(0))
+                       Dim said As List(Of String) = Dialogs(Sub() w.フォルダ削除.PerformClick(), Answer(DialogResult.OK))
+                       Assert.Equal("このフォルダは削除することができません", said(0))
+                       Click(w, VNode(w, "Zenvalin\G"))
+                       w.フォルダ削除.PerformClick()
+                       Assert.Empty(Column("select * from [FolderList]", "FolderName"))
+                       Assert.Equal(0, w.V_TreeView.Nodes(0).Nodes.Count)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CopyingOutRecreatesFoldersAndKeepsExistingFiles()
+        WithWindow(Sub(w)
+                       Dim root As String = Scratch("x.txt", "y.txt", "dest/F/x.txt")
+                       MakeFolders(w, root)
+                       Click(w, RealNode(w, Path.Combine(root, "dest")))
+                       Click(w, VNode(w, "Zenvalin\F"))
+                       w.コピー.PerformClick()
+                       Assert.Equal("dest/F/x.txt", File.ReadAllText(Path.Combine(root, "dest/F/x.txt")))
+                       Assert.Equal("y.txt", File.ReadAllText(Path.Combine(root, "dest/F/S/y.txt")))
+
+                       SelectRows(RightGrid(w), "S", "x.txt")
+                       w.再現ToolStripMenuItem.PerformClick()
+                       Assert.Equal("x.txt", File.ReadAllText(Path.Combine(root, "dest/x.txt")))
+                       Assert.Equal("y.txt", File.ReadAllText(Path.Combine(root, "dest/S/y.txt")))
+                   End Sub)
+    End Sub
+
+End Class
