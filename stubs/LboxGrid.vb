@@ -17,7 +17,8 @@ Namespace Global.lightbox
 
     ''' <summary>
     ''' A list grid: rows are added by AddRow, not by the user, so there is no new-row line at the
-    ''' end and the last row is always the last one added.
+    ''' end and the last row is always the last one added. A click selects the whole row, which is
+    ''' what the callers act on through SelectedRows.
     ''' </summary>
     Public Class LboxGrid
         Inherits DataGridView
@@ -37,6 +38,7 @@ Namespace Global.lightbox
             MyBase.New()
             Me.RowTemplate = New LboxGridRow
             Me.AllowUserToAddRows = False
+            Me.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         End Sub
 
         Public Sub AddColumn(ByVal name As String, ByVal headerText As String, Optional ByVal type As LboxColumnType = LboxColumnType.Text)

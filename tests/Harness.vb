@@ -186,12 +186,14 @@ Public Module Harness
     End Function
 
     ''' <summary>
-    ''' Selects the rows whose FileName is one of names.
+    ''' Selects the rows whose FileName is one of names, as clicks do: the first a plain click on
+    ''' its name, the others with Ctrl.
     ''' </summary>
     Public Sub SelectRows(ByVal grid As lightbox.LboxGrid, ByVal ParamArray names() As String)
-        grid.ClearSelection()
-        For Each row As DataGridViewRow In grid.Rows
-            row.Selected = names.Contains(grid.GetColumnText(row.Index, "FileName"))
+        Dim rows As List(Of Integer) = names.Select(Function(n) Texts(grid, "FileName").IndexOf(n)).ToList
+        grid.CurrentCell = grid("FileName", rows(0))
+        For Each row As Integer In rows.Skip(1)
+            grid.Rows(row).Selected = True
         Next
     End Sub
 
