@@ -16,15 +16,13 @@ Public Class AppTests
     End Function
 
     ''' <summary>
-    ''' The lines of log, once the program that writes it has run.
+    ''' The lines of log, once the programs that write it have written count lines.
     ''' </summary>
-    Private Shared Function Recorded(ByVal log As String) As String()
-        Dim waited As Integer = 0
-        While Not File.Exists(log) And waited < 10000
+    Private Shared Function Recorded(ByVal log As String, Optional ByVal count As Integer = 1) As String()
+        For waited As Integer = 0 To 200
+            If File.Exists(log) AndAlso File.ReadAllLines(log).Length >= count Then Exit For
             Threading.Thread.Sleep(50)
-            waited += 50
-        End While
-        Threading.Thread.Sleep(100)
+        Next
         Return File.ReadAllLines(log)
     End Function
 
@@ -95,9 +93,8 @@ Public Class AppTests
                            w.ファイルを含むフォルダを開く.PerformClick()
                            SelectRows(LeftGrid(w), "a.txt")
                            w.ファイルを含むフォルダを開く1.PerformClick()
-                           Threading.Thread.Sleep(500)
                            Dim line As String = "/select," & Path.Combine(root, "a.txt")
-                           Assert.Equal({line, line}, Recorded(Path.Combine(root, "explorer.log")))
+                           Assert.Equal({line, line}, Recorded(Path.Combine(root, "explorer.log"), 2))
                        Finally
                            Environment.SetEnvironmentVariable("PATH", search)
                        End Try
@@ -140,8 +137,7 @@ Public Class AppTests
                        Raise(w, "V_Grid_CellDoubleClick", New DataGridViewCellEventArgs(1, 0), RightGrid(w))
                        Click(w, RealNode(w, root))
                        Raise(w, "Grid_CellDoubleClick", New DataGridViewCellEventArgs(1, Texts(LeftGrid(w), "FileName").IndexOf("run.sh")), LeftGrid(w))
-                       Threading.Thread.Sleep(500)
-                       Assert.Equal({"", ""}, Recorded(Path.Combine(root, "ran.log")))
+                       Assert.Equal({"", ""}, Recorded(Path.Combine(root, "ran.log"), 2))
                    End Sub)
     End Sub
 
