@@ -62,7 +62,7 @@ Public Module Harness
                  Try
                      body(w)
                  Finally
-                     w.Close()
+                     If Not w.IsDisposed Then w.Close()
                  End Try
              End Sub)
     End Sub
