@@ -348,7 +348,7 @@ Partial Public Class Explorer1
                 ")"
         Else
             ' Top-level folders get an empty ParentsFolder, which is what V_FolderList looks for
-            ' with PFOLD.
+            ' with PFOLD, and a path under the set's TopName, the root node's text.
             sql = "insert into " & _
                 ss3(Table.Folder) & _
                 " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & _
@@ -356,7 +356,7 @@ Partial Public Class Explorer1
                 ",'','" & _
                 FID & _
                 "', " & _
-                ss2("Zenvalin\" & FolderName) & _
+                ss2(Table.TopName & "\" & FolderName) & _
                 ")"
         End If
         db.Execute(sql)
@@ -395,6 +395,8 @@ Partial Public Class Explorer1
             ' FolderDel matches TrNodepath against stored FolderPath values, so the tree path and
             ' the stored path must have the same form.
             FolderDel(TrNodepath)
+            ' The tab shows the parent from now on, which V_Redisplay selects and lists.
+            V_TabControl.SelectedTab.ToolTipText = PTrnodepath
             V_Redisplay(Nothing)
         Else
             MessageBox.Show("このフォルダは削除することができません", "STOP", MessageBoxButtons.OK, _
@@ -520,14 +522,13 @@ Partial Public Class Explorer1
 
                 'フォルダの更新
                 V_RefreshTreeView()
-                'フォルダの選択
-                V_TreeView.SelectedNode = SelectNode(TrNodepath, V_TreeView)
-                V_TreeView.Focus()
+                ' The grid is still ending this edit, so the selections below must not relist it:
+                ' load_flg keeps AfterSelect from listing until the tab's node is selected again.
+                load_flg = False
 
                 '   *****　変更によって移動する場合　*****
                 '移動先ノードの取得
                 Dim node As TreeNodeEx = SelectNode(folname, V_TreeView)
-                ' Selecting the node lists it through db, which closes db, so db connects after.
                 db.Connect()
 
                 ' The node is looked up by the new path, so the tree is refreshed first. Each
@@ -542,6 +543,12 @@ Partial Public Class Explorer1
                 Next
 
                 db.Close()
+                'フォルダの選択
+                V_TreeView.SelectedNode = SelectNode(TrNodepath, V_TreeView)
+                V_TreeView.Focus()
+                load_flg = True
+                ' The row stays in the list; it takes the folder's new path.
+                tempgrid.SetColumnText(e.RowIndex, "FilePath", folname)
             Else
                 '　ファイル名を変更した場合の処理
                 Dim sqlstr As String

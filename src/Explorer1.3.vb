@@ -90,6 +90,8 @@ Partial Public Class Explorer1
         ' always takes this branch.
         If root.Parent IsNot Nothing Then
             FolName = FolderReName(FolName, target.Parent.Tag)
+            ' The node takes the free name, so that its FullPath, and its subfolders', carry it.
+            target.Text = FolName
             ' FolderPath is the node's FullPath. filecopy finds folders by comparing this column
             ' with FullPath, so both must be built the same way.
             insert_Folder = "insert into " & ss3(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])" & _
@@ -183,6 +185,9 @@ Partial Public Class Explorer1
             ProgDialog.Message = "ファイルコピー中..."
             '進行状況ダイアログを表示する
             ProgDialog.Show(Me)
+            ' SelectNode selects a folder row's node; load_flg keeps AfterSelect from relisting the
+            ' grid whose rows this loop walks, and the tab's own node is selected again after it.
+            load_flg = False
             For Each item As LboxGridRow In grid.SelectedRows
                 ' "<DIR>" rows are virtual folders whose FilePath is a path in V_TreeView. All
                 ' other rows are files copied directly.
@@ -232,6 +237,7 @@ Partial Public Class Explorer1
 
             Next
             ProgDialog.Close()
+            SelectNode(V_TabControl.SelectedTab.ToolTipText, V_TreeView)
             Redisplay(selectnode2)
         Else
 
@@ -337,11 +343,10 @@ Partial Public Class Explorer1
 
             For Each Img As String In cls.TabList
                 ExpPath = Img
-                ' A saved real tab whose folder no longer exists opens on the first root node
-                ' instead.
-                If IO.Directory.Exists(ExpPath) Then
-                    newnode = SelectNode(ExpPath, TreeView)
-                Else
+                ' A saved real tab is a tree path. One whose node is not in the tree, or whose folder
+                ' no longer exists, opens on the first root node instead.
+                newnode = SelectNode(ExpPath, TreeView)
+                If newnode.FullPath <> ExpPath OrElse Not IO.Directory.Exists(GetPathFromNode(newnode)) Then
                     newnode = TreeView.Nodes.Item(0)
                 End If
 
@@ -355,9 +360,7 @@ Partial Public Class Explorer1
                 TabControl.SelectedTab.ToolTipText = newnode.FullPath
             Next
             load_flg = False
-            If IO.Directory.Exists(cls.selectnode) Then
-                SelectNode(cls.selectnode, TreeView)
-            Else
+            If SelectNode(cls.selectnode, TreeView).FullPath <> cls.selectnode OrElse Not IO.Directory.Exists(GetPathFromNode(TreeView.SelectedNode)) Then
                 TreeView.SelectedNode = TreeView.Nodes.Item(0)
             End If
             Try
@@ -609,6 +612,8 @@ Partial Public Class Explorer1
 
         Dim vir As New 仮想フォルダ編集
         vir.ShowDialog(Me)
+        ' Sets may have been added or deleted in the dialog, so the switch menu is rebuilt.
+        V_FolderChangeList()
         vir.Dispose()
     End Sub
 

@@ -176,7 +176,7 @@ Partial Public Class Explorer1
 
         ' The tree is reloaded from the database first, so each descendant's FullPath already
         ' carries the new parent name. The descendant FolderPath rows are then rewritten from
-        ' those paths.
+        ' those paths. Selecting the renamed folder listed the old paths, so it is listed again.
         Dim NewNode As TreeNodeEx
         V_RefreshTreeView()
         V_TreeView.SelectedNode = SelectNode(TrNodepath, V_TreeView)
@@ -189,7 +189,7 @@ Partial Public Class Explorer1
             db.Execute(msg)
             db.Close()
         Next
-
+        V_FileList(NewNode.Text, NewNode.Tag)
 
     End Sub
 #Region "Explorer_Control"

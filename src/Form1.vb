@@ -181,8 +181,8 @@ Partial Public Class Explorer1
 
     ''' <summary>
     ''' Inserts each selected file into the file table, under the folder whose ID is the Tag of the
-    ''' selected virtual tab. All inserts share one connection, and the virtual list is reloaded
-    ''' after it closes.
+    ''' selected virtual tab; a folder row is registered with its whole tree, as 登録 does. All
+    ''' inserts share one connection, and the virtual pane is redisplayed after it closes.
     ''' </summary>
     Private Sub 登録ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 登録ToolStripMenuItem.Click
         db.Connect()
@@ -190,14 +190,18 @@ Partial Public Class Explorer1
         Dim grid As LboxGrid = CType(Me.TabControl.SelectedTab.Controls.Item(0), LboxGrid)
         Dim V_grid As LboxGrid = CType(Me.V_TabControl.SelectedTab.Controls.Item(0), LboxGrid)
         For Each d As DataGridViewRow In grid.SelectedRows
-            sql = "insert into " & ss3(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & _
-               ss2(grid.GetColumnText(d.Index, "FileName")) & "," & _
-               ss2(grid.GetColumnText(d.Index, "FilePath")) & "," & ss2(CStr(V_TabControl.SelectedTab.Tag)) & ")"
-            db.Execute(sql)
-            Console.WriteLine(sql)
+            If grid.GetColumnText(d.Index, "Extention") <> "<DIR>" Then
+                sql = "insert into " & ss3(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & _
+                   ss2(grid.GetColumnText(d.Index, "FileName")) & "," & _
+                   ss2(grid.GetColumnText(d.Index, "FilePath")) & "," & ss2(CStr(V_TabControl.SelectedTab.Tag)) & ")"
+                db.Execute(sql)
+                Console.WriteLine(sql)
+            Else
+                FolderRegistration(grid.GetColumnText(d.Index, "FilePath"))
+            End If
         Next
         db.Close()
-        V_FileList(V_TabControl.SelectedTab.Text, (CStr(V_TabControl.SelectedTab.Tag)))
+        V_Redisplay(Nothing)
     End Sub
 
     Private Sub ファイルを含むフォルダを開く1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ファイルを含むフォルダを開く1.Click
@@ -266,8 +270,8 @@ Partial Public Class Explorer1
         外部アプリで開く1.DropDownItems.Add(項目1)
     End Sub
     ''' <summary>
-    ''' Starts the program stored in the clicked item's Tag, passing each selected row's FilePath as
-    ''' its argument.
+    ''' Starts the program stored in the clicked item's Tag, passing each selected row's FilePath, in
+    ''' double quotes, as its argument.
     ''' </summary>
     Private Sub 外部アプリ(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim item As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
@@ -277,7 +281,8 @@ Partial Public Class Explorer1
 
             End If
             Try
-                System.Diagnostics.Process.Start(CStr(item.Tag), d.Cells("FilePath").Value.ToString)
+                ' Quoted, as 外部アプリで開く does, so that a path with spaces stays one argument.
+                System.Diagnostics.Process.Start(CStr(item.Tag), ss(d.Cells("FilePath").Value.ToString))
             Catch ex As Exception
                 'エラーが発生した場合はメッセージを表示する
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, _

@@ -6,11 +6,13 @@ Imports System.IO
 Public Class AppTests
 
     ''' <summary>
-    ''' An executable script in folder that appends its arguments to log.
+    ''' An executable script in folder that appends its arguments to log, a line each (one empty
+    ''' line for none).
     ''' </summary>
     Private Shared Function Recorder(ByVal folder As String, ByVal name As String, ByVal log As String) As String
         Dim script As String = Path.Combine(folder, name)
-        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & log & "'" & vbLf)
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "printf '%s
+' ""$@"" >> '" & log & "'" & vbLf)
         Process.Start("chmod", "+x """ & script & """").WaitForExit()
         Return script
     End Function
@@ -39,7 +41,7 @@ Public Class AppTests
     <Fact>
     Public Sub ApplicationListIsEditedSavedAndOpensTheSelectedFiles()
         WithWindow(Sub(w)
-                       Dim root As String = Scratch("a.txt")
+                       Dim root As String = Scratch("a.txt", "c d.txt")
                        Dim app As String = Recorder(root, "rec.sh", Path.Combine(root, "rec.log"))
                        ListBoth(w, root)
                        Dim rows As Integer = -1
@@ -63,9 +65,9 @@ Public Class AppTests
                        w.ToolStripMenuItem1.DropDownItems(0).PerformClick()
                        Assert.Equal({Path.Combine(root, "a.txt")}, Recorded(Path.Combine(root, "rec.log")))
                        File.Delete(Path.Combine(root, "rec.log"))
-                       SelectRows(LeftGrid(w), "a.txt")
+                       SelectRows(LeftGrid(w), "c d.txt")
                        w.外部アプリで開く1.DropDownItems(0).PerformClick()
-                       Assert.Equal({Path.Combine(root, "a.txt")}, Recorded(Path.Combine(root, "rec.log")))
+                       Assert.Equal({Path.Combine(root, "c d.txt")}, Recorded(Path.Combine(root, "rec.log")))
 
                        Dialogs(Sub() w.ToolStripMenuItem1.DropDownItems("一覧の表示").PerformClick(),
                                Sub(f)

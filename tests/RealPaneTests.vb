@@ -118,9 +118,13 @@ Public Class RealPaneTests
                        w.全て登録.PerformClick()
                        Assert.Equal({"docs", "docs(1)", "f1.txt", "f1.txt", "f2.txt"}, Texts(RightGrid(w), "FileName").OrderBy(Function(n) n))
 
-                       SelectRows(LeftGrid(w), "f2.txt")
+                       NextSecond()
+                       SelectRows(LeftGrid(w), "f2.txt", "docs")
                        w.登録ToolStripMenuItem.PerformClick()
                        Assert.Equal(2, Texts(RightGrid(w), "FileName").Where(Function(n) n = "f2.txt").Count)
+                       Assert.Equal({"Zenvalin\docs(2)\inner"}, Column("select * from [FolderList] where [FolderPath] like '%(2)%inner'", "FolderPath"))
+                       Assert.Empty(Column("select * from [FileList] where [FileName] = 'docs'", "FileName"))
+                       Assert.True(VNode(w, "Zenvalin\docs(2)\inner") IsNot Nothing)
                    End Sub)
     End Sub
 

@@ -96,10 +96,13 @@ Public Class SetsTests
     <Fact>
     Public Sub SwitchingSavesTheLayoutAndRebuildsBothPanesOnTheNewSet()
         WithWindow(Sub(w)
-                       MakeWork()
                        Dim root As String = Scratch("docs/d.txt")
                        Click(w, RealNode(w, root))
-                       w.GetType.GetMethod("V_FolderChangeList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(w, Nothing)
+                       ' A set added in 仮想フォルダの編集 is offered by the menu once the dialog closes.
+                       Dialogs(Sub() w.仮想フォルダの編集ToolStripMenuItem.PerformClick(),
+                               Sub(f) CType(f, 仮想フォルダ編集).追加.PerformClick(),
+                               Named("Work"), Answer(DialogResult.OK),
+                               Sub(f) CType(f, 仮想フォルダ編集).閉じる.PerformClick())
                        w.仮想フォルダの切り替え.DropDownItems(1).PerformClick()
                        Assert.True(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "Zenvalin.xml")))
                        Assert.Equal("Work", w.V_TreeView.Nodes(0).Text)
@@ -115,6 +118,9 @@ Public Class SetsTests
                        w.登録.PerformClick()
                        Assert.Equal({"docs", "docs(1)"}, Column("select * from [Work_FolderList] order by [FolderName]", "FolderName"))
                        Assert.Equal({"d.txt", "d.txt"}, Column("select * from [Work_FileList]", "FileName"))
+                       NextSecond()
+                       w.フォルダ追加1.PerformClick()
+                       Assert.Equal({"Work\新規フォルダ"}, Column("select * from [Work_FolderList] where [FolderName] = '新規フォルダ'", "FolderPath"))
 
                        Dialogs(Sub() w.仮想フォルダの編集ToolStripMenuItem.PerformClick(),
                                Sub(f)

@@ -42,7 +42,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub ClosingSavesTheLayoutAndTheNextStartRestoresIt()
+        Dim folder As String = Nothing
         WithWindow(Sub(w)
+                       Dim node As TreeNode = RealNode(w, Application.StartupPath)
+                       Click(w, node)
+                       folder = node.FullPath
                        Execute("insert into [FolderList] values ('A', '', 'A1', 'Zenvalin\A')",
                                "insert into [FileList] ([FileName], [FileAddress], [FolderID]) values ('f.txt', '/nowhere/f.txt', 'A1')")
                        w.V_再表示.PerformClick()
@@ -62,6 +66,9 @@ Public Class StartTests
                        Assert.Equal({"f.txt"}, Texts(RightGrid(w), "FileName"))
                        Assert.False(w.TabControl.Visible)
                        Assert.False(w.ファイル一覧の表示.Checked)
+                       ' The left tab reopens on the folder it showed, which is selected again.
+                       Assert.Equal({folder, folder}, {w.TabControl.SelectedTab.ToolTipText, w.TreeView.SelectedNode.FullPath})
+                       Assert.Contains("Zenvalin.Tests.dll", Texts(LeftGrid(w), "FileName"))
                    End Sub, fresh:=False)
     End Sub
 

@@ -83,6 +83,12 @@ Public Class VirtualPaneTests
                        Dim u As String = VNode(w, "Zenvalin\" & name & "\t\u").Tag.ToString
                        Assert.Equal({"c.txt"}, Column("select * from [FileList] where [FolderID] = '" & u & "'", "FileName"))
                        Assert.Equal(1, Column("select * from [FileList] where [FileName] = 'a.txt' and [FolderID] = '" & VNode(w, "Zenvalin\" & name).Tag.ToString & "'", "ID").Count)
+
+                       ' The same node again is stored as name(1), with paths of its own.
+                       NextSecond()
+                       Raise(w, "V_TreeView_DragDrop", DragOnto(w.V_TreeView.Nodes(0), node), w.V_TreeView)
+                       Assert.Equal({"Zenvalin\" & name & "(1)\t\u"}, Column("select * from [FolderList] where [FolderName] = 'u' and [FolderPath] like '%(1)%'", "FolderPath"))
+                       Assert.Equal(name & "(1)", w.V_TreeView.SelectedNode.Text)
                    End Sub)
     End Sub
 
@@ -107,9 +113,10 @@ Public Class VirtualPaneTests
                        Dim name As Integer = grid.Columns("FileName").Index
                        Dim rename As Action(Of Integer, String) =
                            Sub(row, text)
-                               Raise(w, "lboxG_CellBeginEdit", New DataGridViewCellCancelEventArgs(name, row), grid)
-                               grid.SetColumnText(row, "FileName", text)
-                               Raise(w, "lboxG_CellEndEdit", New DataGridViewCellEventArgs(name, row), grid)
+                               grid.CurrentCell = grid(name, row)
+                               grid.BeginEdit(True)
+                               grid.EditingControl.Text = text
+                               grid.EndEdit()
                            End Sub
                        Dim said As List(Of String) = Dialogs(Sub() rename(1, "F"), Answer(DialogResult.OK))
                        Assert.StartsWith("G の名前を変更できません。", said(0))
@@ -117,10 +124,12 @@ Public Class VirtualPaneTests
                        Assert.Equal({"G"}, Column("select * from [FolderList] where [FolderID] = 'G1'", "FolderName"))
 
                        rename(0, "H")
+                       Assert.Equal({"H", "G"}, Texts(grid, "FileName"))
                        Assert.Equal({"Zenvalin\H"}, Column("select * from [FolderList] where [FolderID] = 'F1'", "FolderPath"))
                        Assert.Equal({"Zenvalin\H\S"}, Column("select * from [FolderList] where [FolderID] = 'S1'", "FolderPath"))
 
-                       Click(w, VNode(w, "Zenvalin\H"))
+                       Raise(w, "V_Grid_CellDoubleClick", New DataGridViewCellEventArgs(1, 0), grid)
+                       Assert.Equal({"S", "x.txt", "gone.txt"}, Texts(grid, "FileName"))
                        rename(1, "z.txt")
                        Assert.Equal({"z.txt"}, Column("select * from [FileList] where [FileAddress] like '%x.txt'", "FileName"))
                    End Sub)
@@ -148,6 +157,9 @@ Public Class VirtualPaneTests
                        Assert.Equal({"Zenvalin\K"}, Column("select * from [FolderList] where [FolderID] = 'F1'", "FolderPath"))
                        Assert.Equal({"Zenvalin\K\S"}, Column("select * from [FolderList] where [FolderID] = 'S1'", "FolderPath"))
                        Assert.Equal("S", VNode(w, "Zenvalin\K\S").Text)
+                       SelectRows(RightGrid(w), "S")
+                       w.V_削除.PerformClick()
+                       Assert.Empty(Column("select * from [FolderList] where [FolderID] = 'S1'", "FolderName"))
                    End Sub)
     End Sub
 
@@ -158,6 +170,17 @@ Public Class VirtualPaneTests
                        Execute("insert into [FolderList] values ('G', '', 'G1', 'Zenvalin\G')",
                                "insert into [FileList] ([FileName], [FileAddress], [FolderID]) values ('r.txt', '/nowhere/r.txt', '')")
                        w.V_再表示.PerformClick()
+                       ' S is opened from F's list; the click that opens its node's menu leaves the selection.
+                       Click(w, VNode(w, "Zenvalin\F"))
+                       Raise(w, "V_Grid_CellDoubleClick", New DataGridViewCellEventArgs(1, 0), RightGrid(w))
+                       Click(w, VNode(w, "Zenvalin\F\S"))
+                       w.フォルダ削除.PerformClick()
+                       Assert.Equal("Zenvalin\F", w.V_TreeView.SelectedNode.FullPath)
+                       Assert.Equal("F", w.V_TabControl.SelectedTab.Text)
+                       Assert.Equal({"x.txt", "gone.txt"}, Texts(RightGrid(w), "FileName"))
+                       Assert.Empty(Column("select * from [FileList] where [FolderID] = 'S1'", "FileName"))
+
+                       Click(w, w.V_TreeView.Nodes(0))
                        SelectRows(RightGrid(w), "F", "r.txt")
                        w.V_削除.PerformClick()
                        Assert.Equal({"G"}, Texts(RightGrid(w), "FileName"))
@@ -185,10 +208,11 @@ Public Class VirtualPaneTests
                        Assert.Equal("dest/F/x.txt", File.ReadAllText(Path.Combine(root, "dest/F/x.txt")))
                        Assert.Equal("y.txt", File.ReadAllText(Path.Combine(root, "dest/F/S/y.txt")))
 
-                       SelectRows(RightGrid(w), "S", "x.txt")
+                       SelectRows(RightGrid(w), "x.txt", "S")
                        w.再現ToolStripMenuItem.PerformClick()
                        Assert.Equal("x.txt", File.ReadAllText(Path.Combine(root, "dest/x.txt")))
                        Assert.Equal("y.txt", File.ReadAllText(Path.Combine(root, "dest/S/y.txt")))
+                       Assert.Equal("Zenvalin\F", w.V_TreeView.SelectedNode.FullPath)
                    End Sub)
     End Sub
 
