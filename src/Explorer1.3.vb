@@ -344,7 +344,9 @@ Partial Public Class Explorer1
             For Each Img As String In cls.TabList
                 ExpPath = Img
                 ' A saved real tab is a tree path. One whose node is not in the tree, or whose folder
-                ' no longer exists, opens on the first root node instead.
+                ' no longer exists, opens on the first root node instead. New_F_list leaves load_flg
+                ' True, so it is set False again before each lookup selects the node.
+                load_flg = False
                 newnode = SelectNode(ExpPath, TreeView)
                 If newnode.FullPath <> ExpPath OrElse Not IO.Directory.Exists(GetPathFromNode(newnode)) Then
                     newnode = TreeView.Nodes.Item(0)

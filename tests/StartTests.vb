@@ -44,7 +44,10 @@ Public Class StartTests
     Public Sub ClosingSavesTheLayoutAndTheNextStartRestoresIt()
         Dim folder As String = Nothing
         WithWindow(Sub(w)
+                       ' The first left tab on the output folder's parent; a second one opened there walks down to the output folder.
                        Dim node As TreeNode = RealNode(w, Application.StartupPath)
+                       Click(w, node.Parent)
+                       w.新規タブ追加.PerformClick()
                        Click(w, node)
                        folder = node.FullPath
                        Execute("insert into [FolderList] values ('A', '', 'A1', 'Zenvalin\A')",
@@ -66,9 +69,13 @@ Public Class StartTests
                        Assert.Equal({"f.txt"}, Texts(RightGrid(w), "FileName"))
                        Assert.False(w.TabControl.Visible)
                        Assert.False(w.ファイル一覧の表示.Checked)
-                       ' The left tab reopens on the folder it showed, which is selected again.
-                       Assert.Equal({folder, folder}, {w.TabControl.SelectedTab.ToolTipText, w.TreeView.SelectedNode.FullPath})
-                       Assert.Contains("Zenvalin.Tests.dll", Texts(LeftGrid(w), "FileName"))
+                       ' Each left tab reopens on the folder it showed, and the last one's folder is selected again.
+                       Dim tabs As List(Of TabPage) = w.TabControl.TabPages.Cast(Of TabPage).ToList
+                       Assert.Equal({"Debug", "net48"}, tabs.Select(Function(t) t.Text))
+                       Assert.Equal({folder.Substring(0, folder.LastIndexOf("\")), folder}, tabs.Select(Function(t) t.ToolTipText))
+                       Assert.Equal(folder, w.TreeView.SelectedNode.FullPath)
+                       Assert.Contains("net48", Texts(CType(tabs(0).Controls(0), lightbox.LboxGrid), "FileName"))
+                       Assert.Contains("Zenvalin.Tests.dll", Texts(CType(tabs(1).Controls(0), lightbox.LboxGrid), "FileName"))
                    End Sub, fresh:=False)
     End Sub
 
