@@ -78,7 +78,8 @@ Public Class DbOracle
             ' Clearing myCon makes a later Close skip the connection block.
             myCon = Nothing
             _myError = "接続エラーです" & vbCrLf
-            _myError = _myError & "接続文字列=" & myConnectString & vbCrLf
+            ' The password is masked, since this message may be shown or logged.
+            _myError = _myError & "接続文字列=" & System.Text.RegularExpressions.Regex.Replace(myConnectString, "Password=[^;]*", "Password=****") & vbCrLf
             _myError = _myError & "システムのメッセージ=" & exp.Message & vbCrLf
             Return False                                            '失敗'
         End Try
@@ -308,7 +309,8 @@ Public Class DbOdbc
             ' myCon is left as Nothing so Close does not touch a connection that never opened.
             myCon = Nothing
             _myError = "接続エラーです" & vbCrLf
-            _myError = _myError & "接続文字列=" & myConnectString & vbCrLf
+            ' The password is masked, since this message may be shown or logged.
+            _myError = _myError & "接続文字列=" & System.Text.RegularExpressions.Regex.Replace(myConnectString, "PWD=[^;]*", "PWD=****") & vbCrLf
             _myError = _myError & "システムのメッセージ=" & exp.Message & vbCrLf
             Return False                                            '失敗'
         End Try

@@ -45,7 +45,8 @@ Public Class DbSql
             myCon = Nothing
             ' ex.messageにはsystem.dataのエラーメッセージ
             Me._myError = "接続エラーです" & vbCrLf
-            Me._myError = Me._myError & "接続文字列=" & Me.myConnectString & vbCrLf
+            ' The password is masked, since this message may be shown or logged.
+            Me._myError = Me._myError & "接続文字列=" & System.Text.RegularExpressions.Regex.Replace(Me.myConnectString, "Password=[^;]*", "Password=****") & vbCrLf
             Me._myError = Me._myError & "システムのメッセージ=" & ex.Message & vbCrLf
             Return False
         End Try
@@ -98,8 +99,12 @@ Public Class DbSql
         Dim cmdNonQuery As SqlCommand
         Dim ret As Integer
 
-        ' This uses its own command but shares myCon, so any reader left open by Query must be
-        ' finished first.
+        ' This uses its own command but shares myCon, so a reader left open by Query is closed
+        ' first, as Query does before its own command.
+        If Me.myReader IsNot Nothing AndAlso _
+           Me.myReader.IsClosed = False Then
+            Me.myReader.Close()
+        End If
         cmdNonQuery = New SqlCommand
         cmdNonQuery.CommandText = SQL
         cmdNonQuery.Connection = myCon

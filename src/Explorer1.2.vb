@@ -6,6 +6,7 @@ Partial Public Class Explorer1
 
     Dim nocell As Boolean           '空き領域でのクリックを判定
     Dim fname As String             'ファイル名
+    Dim lastID As String            '最後に作成したID
     ''' <summary>
     ''' Reset to 0 before folders dropped on the list are registered.
     ''' </summary>
@@ -34,7 +35,9 @@ Partial Public Class Explorer1
         prg.Title = "表示中．．．"
         prg.Message = "ファイル検索中・・・"
         prg.Minimum = 0
-        prg.Maximum = num
+        ' The rows count the folder rows listed above as well as the files, so Value, the row
+        ' index, stays within Maximum.
+        prg.Maximum = num + i
         prg.Value = 0
 
         Try
@@ -85,6 +88,9 @@ Partial Public Class Explorer1
             End While
             prg.Close()
         Catch ex As Exception
+            ' The rows listed so far stay; the dialog is closed and the failure is shown.
+            prg.Close()
+            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
         ' This runs after the outer Try, so the connection is closed even when listing fails part
         ' way.
@@ -180,13 +186,20 @@ Partial Public Class Explorer1
         '年
         tempID = dt.Year
         ' Month, day and hour each become one character, using the value as an index into str:
-        ' month 1–12 gives "2"–"C", day 1–31 gives "2"–"W", hour 0–23 gives "1"–"O". Minute and
-        ' second follow as plain numbers without padding.
+        ' month 1–12 gives "2"–"C", day 1–31 gives "2"–"W", hour 0–23 gives "1"–"O". Minute,
+        ' second and millisecond follow at a fixed width, so two times never give the same text.
         tempID = tempID & str(dt.Month)
         tempID = tempID & str(dt.Day)
         tempID = tempID & str(dt.Hour)
-        tempID = tempID & dt.Minute.ToString
-        tempID = tempID & dt.Second.ToString
+        tempID = tempID & dt.Minute.ToString("00")
+        tempID = tempID & dt.Second.ToString("00")
+        tempID = tempID & dt.Millisecond.ToString("000")
+        ' A second call within the same millisecond waits for the next one.
+        If tempID = lastID Then
+            Threading.Thread.Sleep(1)
+            Return Create_ID()
+        End If
+        lastID = tempID
         Return tempID
     End Function
 
@@ -753,8 +766,9 @@ Partial Public Class Explorer1
                     e.Effect = DragDropEffects.None
                 End If
             Next
-            ' Folders are only registered when the drop lands on a node.
-            If targetNode IsNot Nothing Then
+            ' Folders are only registered when the drop lands on a node and holds no plain file,
+            ' the same rule as in DragOver.
+            If targetNode IsNot Nothing AndAlso e.Effect <> DragDropEffects.None Then
                 db.Connect()
 
                 For Each fname As String In files

@@ -21,8 +21,9 @@ Partial Public Class Explorer1
         db.Connect()
         Dim addnode As New TreeNodeEx(tarnode.Text, "")
 
+        ' The folder row and its files share one ID.
         ID = Create_ID()
-        addnode.Tag = Create_ID()
+        addnode.Tag = ID
         addnode.ContextMenuStrip = Me.ContextMenuStrip1
         ' The node must be in the tree before DB_insert_Folder, which reads its Parent.Tag and
         ' FullPath. FullPath becomes the FolderPath that filecopy later looks up.
@@ -398,9 +399,10 @@ Partial Public Class Explorer1
 
     Public Function XML_Read() As FormInfo
         Dim FF As FormInfo = New FormInfo
+        Dim reader As System.Xml.XmlReader = Nothing
 
         Try
-            Dim reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(Application.StartupPath & "\" & Table.TopName & ".xml")
+            reader = System.Xml.XmlReader.Create(Application.StartupPath & "\" & Table.TopName & ".xml")
             While reader.Read()
                 ' Each list section reads until the opening tag of the next section and stops on
                 ' it, so the file must list ExpNode, V_ExpNode, TabList, V_TabList and
@@ -493,6 +495,7 @@ Partial Public Class Explorer1
             ' Any failure, including a missing file, returns Nothing, and Form_Reproduction then
             ' returns False.
             FF = Nothing
+            If reader IsNot Nothing Then reader.Close()
         End Try
         Return FF
     End Function
@@ -546,8 +549,11 @@ Partial Public Class Explorer1
             Dim fs As FileStream = New FileStream(Application.StartupPath & "\ApplicationList.xml", FileMode.Open)
             Dim Applist() As ApplicationList
             '読み込んで逆シリアル化する
-            Applist = CType(ser.Deserialize(fs), ApplicationList())
-            fs.Close()
+            Try
+                Applist = CType(ser.Deserialize(fs), ApplicationList())
+            Finally
+                fs.Close()
+            End Try
             Return Applist
         Else
 

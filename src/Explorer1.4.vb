@@ -205,9 +205,11 @@ Partial Public Class Explorer1
 
     Private Sub TreeView_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView.NodeMouseClick
         ' Setting SelectedNode below raises AfterSelect. The flag makes that handler skip a second
-        ' listing, and that handler clears the flag again.
+        ' listing. It is cleared right after, since no AfterSelect comes when the node was already
+        ' selected.
         nodeclick = True
         TreeView.SelectedNode = e.Node
+        nodeclick = False
         TabControl.SelectedTab.ToolTipText = TreeView.SelectedNode.FullPath
         _selectNode = e.Node
         _selectNodePath = e.Node.FullPath
@@ -381,7 +383,10 @@ Partial Public Class Explorer1
             load_flg = True
             p.Dispose()
         Catch ex As Exception
-
+            ' A folder that cannot be listed, such as the root, leaves the tree selections and the
+            ' dialog as they were before the listing.
+            load_flg = True
+            If p IsNot Nothing Then p.Dispose()
         End Try
     End Sub
     Private Function Folder_List(ByVal Grid As lightbox.LboxGrid, ByVal FolderPath As String, ByVal i As Integer, Optional ByVal pd As ProgressDialog = Nothing) As Integer
@@ -570,29 +575,35 @@ Partial Public Class Explorer1
         Dim i As Integer
         Dim name As String
         Dim nodeID As String
-        list = IO.Directory.GetDirectories(folderpath, "*", IO.SearchOption.TopDirectoryOnly)
-        ' The parent virtual folder is found by the path held in the virtual tab's ToolTipText.
-        ' Its Tag is the parent's FolderID.
-        Dim Node As TreeNodeEx = SelectNode(V_TabControl.SelectedTab.ToolTipText, V_TreeView)
-        ' The index grows after every registered folder, so folders in one batch get different
-        ' suffixes.
-        nodeID = Create_ID() & index
-        index += 1
-        ary = folderpath.Split(IO.Path.DirectorySeparatorChar)
-        name = ary(ary.Length - 1)
-        name = FolderReName(name, Node.Tag)
-        Dim Query As String
-        Query = "select * from " & ss3(Table.Folder) & " where "
-        name = FolderReName(name, Node.Tag)
-        Query = "insert into " & ss3(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & ss2(name) & "," & ss2(Node.Tag) & "," & ss2(nodeID) & ", " & ss2(Node.FullPath & "\" & name) & ")"
-
-        db.Execute(Query)
-        DB_insert_File(folderpath, nodeID)
-
-        For Each s In list
-            SubFolderRegistration(s, nodeID, Node.FullPath & "\" & name)
+        ' A folder that cannot be read is reported, and the caller goes on with the next row and
+        ' closes its connection.
+        Try
+            list = IO.Directory.GetDirectories(folderpath, "*", IO.SearchOption.TopDirectoryOnly)
+            ' The parent virtual folder is found by the path held in the virtual tab's ToolTipText.
+            ' Its Tag is the parent's FolderID.
+            Dim Node As TreeNodeEx = SelectNode(V_TabControl.SelectedTab.ToolTipText, V_TreeView)
+            ' The index grows after every registered folder, so folders in one batch get different
+            ' suffixes.
+            nodeID = Create_ID() & index
             index += 1
-        Next
+            ary = folderpath.Split(IO.Path.DirectorySeparatorChar)
+            name = ary(ary.Length - 1)
+            name = FolderReName(name, Node.Tag)
+            Dim Query As String
+            Query = "select * from " & ss3(Table.Folder) & " where "
+            name = FolderReName(name, Node.Tag)
+            Query = "insert into " & ss3(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & ss2(name) & "," & ss2(Node.Tag) & "," & ss2(nodeID) & ", " & ss2(Node.FullPath & "\" & name) & ")"
+
+            db.Execute(Query)
+            DB_insert_File(folderpath, nodeID)
+
+            For Each s In list
+                SubFolderRegistration(s, nodeID, Node.FullPath & "\" & name)
+                index += 1
+            Next
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+        End Try
         Return i
     End Function
     Private Function SubFolderRegistration(ByVal folderpath As String, ByVal ParID As String, ByVal ParPath As String) As Integer
@@ -602,9 +613,9 @@ Partial Public Class Explorer1
         Dim i As Integer
         Dim name As String
         Dim path As String
-        ' The child ID is the parent ID followed by the running index. For example, parent "X0"
-        ' with index 1 gives "X01".
-        Dim nodeID = ParID & index
+        ' The child ID is the parent ID, "-" and the running index. For example, parent "X0" with
+        ' index 1 gives "X0-1"; the "-" keeps it apart from parent "X01"'s children.
+        Dim nodeID = ParID & "-" & index
         list = IO.Directory.GetDirectories(folderpath, "*", IO.SearchOption.TopDirectoryOnly)
         ary = folderpath.Split(IO.Path.DirectorySeparatorChar)
         name = ary(ary.Length - 1)

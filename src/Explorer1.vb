@@ -56,8 +56,9 @@ Partial Public Class Explorer1
         If db.Connect = False Then
             Dim msg As String = db.myError
             Console.WriteLine(msg)
-            If MessageBox.Show("データベースが存在しません。" & vbNewLine & "MDBファイルを作成しますか？" & "　　　", "エラー", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
-                MDB_CRTDATABASE(Application.StartupPath + "\Zenvalin.mdb")
+            ' A database that cannot be created closes the program, as No does.
+            If MessageBox.Show("データベースが存在しません。" & vbNewLine & "MDBファイルを作成しますか？" & "　　　", "エラー", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes _
+               AndAlso MDB_CRTDATABASE(Application.StartupPath + "\Zenvalin.mdb") Then
                 dbpath = Application.StartupPath + "\Zenvalin.mdb"
                 db = New DbAccess(dbpath)
                 db.Connect()
@@ -107,6 +108,8 @@ Partial Public Class Explorer1
             ConTextMenuInsert()
             ConTextMenuInsert1()
             V_FolderChangeList()
+        Else
+            db.Close()
         End If
 
     End Sub
@@ -114,14 +117,15 @@ Partial Public Class Explorer1
 
     ''' <summary>
     ''' Creates a Jet 4.0 database (Engine Type=5) with three tables. It seeds the Information row
-    ''' that the load step requires. Any exception gives False, and tables created before the
-    ''' failure stay in the file.
+    ''' that the load step requires. Any exception is shown and gives False, and tables created
+    ''' before the failure stay in the file.
     ''' </summary>
     Public Function MDB_CRTDATABASE(ByVal PistrMakPath As String) As Boolean
         Dim blnRet As Boolean
         blnRet = False
         Dim Dbcatalog As ADOX.Catalog
         Dim Dbtable As ADOX.Table
+        Dim db As DbAccess = Nothing
         Dim strCnnctAccessDB As String = _
             "Provider=Microsoft.Jet.OLEDB.4.0;" & _
             "Data Source=" & PistrMakPath & _
@@ -139,7 +143,6 @@ Partial Public Class Explorer1
             'テーブル作成
             Dbtable = New ADOX.Table
             Dim strSql As String
-            Dim db As DbAccess
             strSql = "create table [FileList] ([FileName] VARCHAR(50),[FileAddress] VARCHAR(150),[FolderID] VARCHAR(50),[Explanation] VARCHAR(90),[ID] COUNTER,primary key([ID]))"
             db = New DbAccess(PistrMakPath)
             db.Connect()
@@ -157,7 +160,8 @@ Partial Public Class Explorer1
             blnRet = True
 
         Catch objEx As Exception
-
+            If db IsNot Nothing Then db.Close()
+            MessageBox.Show(objEx.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End Try
 
         'ADOXオブジェクト開放
@@ -491,7 +495,8 @@ Partial Public Class Explorer1
 
     ''' <summary>
     ''' Set before the selection change below, so that the AfterSelect it raises skips loading the
-    ''' file list a second time. AfterSelect clears the flag again.
+    ''' file list a second time. It is cleared right after, since no AfterSelect comes when the
+    ''' node was already selected.
     ''' </summary>
     Private Sub V_TreeView_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles V_TreeView.NodeMouseClick
         V_nodeclick = True
@@ -503,6 +508,7 @@ Partial Public Class Explorer1
             PTrnodepath = Nothing
         End If
         V_TreeView.SelectedNode = e.Node
+        V_nodeclick = False
         Dim PDiag As ProgressDialog = New ProgressDialog()
 
         ' For the top node the tab caption becomes the node text.

@@ -50,7 +50,7 @@ Partial Public Class Explorer1
     ''' <summary>
     ''' Fills the search-result tab with one row per found file. load_flg stays False while rows are
     ''' added. If any file cannot be read, for example because it was removed after the search,
-    ''' listing stops at that row and load_flg stays False.
+    ''' listing stops at that row.
     ''' </summary>
     Private Sub Search_List(ByVal file As System.Collections.ObjectModel.ReadOnlyCollection(Of String))
         Dim grid As LboxGrid = Load_Add_List(Me.TabControl, "検索結果", "", "", False)
@@ -75,6 +75,7 @@ Partial Public Class Explorer1
             Next
             load_flg = (True)
         Catch ex As Exception
+            load_flg = (True)
         End Try
 
     End Sub
@@ -376,7 +377,7 @@ Class MainClass
 
         For Each tabP As TabPage In Explorer1.TabControl.TabPages
             ' File tabs without a ToolTipText are left out; virtual tabs are all saved.
-            If tabP.ToolTipText Is Nothing = False Then
+            If tabP.ToolTipText <> "" Then
                 FI.TabList.Add(tabP.ToolTipText)
 
             End If

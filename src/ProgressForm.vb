@@ -60,15 +60,12 @@ Public Class ProgressDialog
         End Set
     End Property
 
-    ''' <summary>
-    ''' A value outside Minimum..Maximum is held at the nearer end instead of throwing.
-    ''' </summary>
     Public Property Value() As Integer
         Get
             Return ProgressBar1.Value
         End Get
         Set(ByVal value As Integer)
-            ProgressBar1.Value = Math.Max(Minimum, Math.Min(value, Maximum))
+            ProgressBar1.Value = value
         End Set
     End Property
 

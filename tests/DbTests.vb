@@ -44,6 +44,12 @@ Public Class DbTests
         Assert.False(db.Read())
         db.Close()
         IO.File.Delete(file)
+
+        ' A failed connection's message names the connection string without its password.
+        Dim wrong As DbInterface = New DbOdbc("NoSuchDriver", "", file, "user", "secret")
+        Assert.False(wrong.Connect())
+        Assert.Contains("UID=user;PWD=****;", wrong.myError)
+        Assert.DoesNotContain("secret", wrong.myError)
     End Sub
 
 End Class

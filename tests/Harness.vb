@@ -224,15 +224,4 @@ Public Module Harness
         db.Close()
     End Sub
 
-    ''' <summary>
-    ''' Create_ID names folders by the second: this waits for the next one, so that folders made
-    ''' one after the other get different IDs.
-    ''' </summary>
-    Public Sub NextSecond()
-        Dim second As Integer = Date.Now.Second
-        While Date.Now.Second = second
-            Thread.Sleep(20)
-        End While
-    End Sub
-
 End Module

@@ -32,12 +32,15 @@ Public Class ProgressTests
                            rows.Add("insert into [FileList] ([FileName], [FileAddress], [FolderID]) values ('f" & i & "', '/nowhere/f" & i & "', '')")
                        Next
                        Execute(rows.ToArray)
-                       Dim seen As List(Of String) = Watch(Sub() w.V_再表示.PerformClick(), False)
+                       Dim seen As List(Of String) = Nothing
+                       ' No error is shown on the way.
+                       Dialogs(Sub() seen = Watch(Sub() w.V_再表示.PerformClick(), False))
                        Dim names As List(Of String) = Texts(RightGrid(w), "FileName")
                        Assert.Equal(162, names.Count)
                        Assert.Equal({"A", "B", "f1"}, names.Take(3))
                        Assert.Equal("f160", names.Last)
-                       Assert.Contains(seen, Function(s) s.StartsWith("表示中．．． 160件中　"))
+                       ' The count is of all the rows, folders as well as files.
+                       Assert.Contains(seen, Function(s) s.StartsWith("表示中．．． 162件中　"))
                    End Sub)
     End Sub
 

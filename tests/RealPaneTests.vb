@@ -29,6 +29,16 @@ Public Class RealPaneTests
 
                        Click(w, w.TreeView.Nodes(0))
                        Assert.Equal({"/"}, Texts(LeftGrid(w), "FileName"))
+
+                       ' 上へ from a drive reaches the root, which has no folder to list; a move by the
+                       ' keyboard then lists again, and so it does after a click on the selected node.
+                       Click(w, w.TreeView.Nodes(0).Nodes(0))
+                       w.上へ.PerformClick()
+                       w.TreeView.SelectedNode = RealNode(w, root)
+                       Assert.Contains("d.txt", Texts(LeftGrid(w), "FileName"))
+                       Click(w, RealNode(w, root))
+                       w.TreeView.SelectedNode = RealNode(w, Path.Combine(root, "sub"))
+                       Assert.Equal({"c.txt"}, Texts(LeftGrid(w), "FileName"))
                    End Sub)
     End Sub
 
@@ -106,6 +116,7 @@ Public Class RealPaneTests
     Public Sub RegisterPutsFilesAndWholeFoldersIntoTheVirtualFolder()
         WithWindow(Sub(w)
                        Dim root As String = Scratch("f1.txt", "f2.txt", "docs/d.txt", "docs/inner/i.txt")
+                       Dim deep As String = Scratch("tree/a/a1/", "tree/b/b1/", "tree/c/c1/", "tree/d/d1/", "tree/e/e1/", "tree/f/f1/", "gone/")
                        Click(w, RealNode(w, root))
                        SelectRows(LeftGrid(w), "f1.txt", "docs")
                        w.登録.PerformClick()
@@ -114,17 +125,24 @@ Public Class RealPaneTests
                        Assert.Equal({"d.txt", "f1.txt", "i.txt"}, Column("select * from [FileList] order by [FileName]", "FileName"))
                        Assert.True(VNode(w, "Zenvalin\docs\inner") IsNot Nothing)
 
-                       NextSecond()
                        w.全て登録.PerformClick()
                        Assert.Equal({"docs", "docs(1)", "f1.txt", "f1.txt", "f2.txt"}, Texts(RightGrid(w), "FileName").OrderBy(Function(n) n))
 
-                       NextSecond()
                        SelectRows(LeftGrid(w), "f2.txt", "docs")
                        w.登録ToolStripMenuItem.PerformClick()
                        Assert.Equal(2, Texts(RightGrid(w), "FileName").Where(Function(n) n = "f2.txt").Count)
                        Assert.Equal({"Zenvalin\docs(2)\inner"}, Column("select * from [FolderList] where [FolderPath] like '%(2)%inner'", "FolderPath"))
                        Assert.Empty(Column("select * from [FileList] where [FileName] = 'docs'", "FileName"))
                        Assert.True(VNode(w, "Zenvalin\docs(2)\inner") IsNot Nothing)
+
+                       ' Six folders with a folder each all keep IDs of their own; a folder gone since
+                       ' it was listed is reported, and the other rows are still registered.
+                       Click(w, RealNode(w, deep))
+                       Directory.Delete(Path.Combine(deep, "gone"))
+                       Dim said As List(Of String) = Dialogs(Sub() w.全て登録.PerformClick(), Answer(DialogResult.OK))
+                       Assert.Contains(Path.Combine(deep, "gone"), said(0))
+                       Assert.Equal(13, Column("select * from [FolderList] where [FolderPath] like 'Zenvalin\tree%'", "FolderID").Count)
+                       Assert.Equal("Zenvalin\tree\f\f1", VNode(w, "Zenvalin\tree\f\f1").FullPath)
                    End Sub)
     End Sub
 

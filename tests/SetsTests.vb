@@ -114,11 +114,9 @@ Public Class SetsTests
                        Click(w, RealNode(w, root))
                        SelectRows(LeftGrid(w), "docs")
                        w.登録.PerformClick()
-                       NextSecond()
                        w.登録.PerformClick()
                        Assert.Equal({"docs", "docs(1)"}, Column("select * from [Work_FolderList] order by [FolderName]", "FolderName"))
                        Assert.Equal({"d.txt", "d.txt"}, Column("select * from [Work_FileList]", "FileName"))
-                       NextSecond()
                        w.フォルダ追加1.PerformClick()
                        Assert.Equal({"Work\新規フォルダ"}, Column("select * from [Work_FolderList] where [FolderName] = '新規フォルダ'", "FolderPath"))
 

@@ -15,6 +15,16 @@ Public Class StartTests
                  Assert.True(w.IsDisposed)
                  Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Zenvalin.mdb")))
 
+                 ' A database that cannot be created, here for a folder in its place, is reported and closes.
+                 Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Zenvalin.mdb"))
+                 Try
+                     w = Global.Zenvalin.My.MyProject.Forms.Explorer1
+                     Dialogs(Sub() w.Show(), Answer(DialogResult.Yes), Answer(DialogResult.OK))
+                     Assert.True(w.IsDisposed)
+                 Finally
+                     Directory.Delete(Path.Combine(Application.StartupPath, "Zenvalin.mdb"))
+                 End Try
+
                  w = Global.Zenvalin.My.MyProject.Forms.Explorer1
                  Dialogs(Sub() w.Show(), Answer(DialogResult.Yes))
                  Assert.Equal({"Zenvalin"}, Column("select * from [Information] where [FileTableName] = 'FileList' and [FolderTableName] = 'FolderList' and [NowTable] = 1", "TopName"))

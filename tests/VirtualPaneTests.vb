@@ -44,6 +44,11 @@ Public Class VirtualPaneTests
                        Assert.Equal("F", w.V_TabControl.SelectedTab.Text)
                        w.V_上へ.PerformClick()
                        Assert.Equal({"F"}, Texts(grid, "FileName"))
+                       ' After a second click on the selected node, a move by the keyboard lists the node moved to.
+                       Click(w, VNode(w, "Zenvalin\F"))
+                       Click(w, VNode(w, "Zenvalin\F"))
+                       w.V_TreeView.SelectedNode = VNode(w, "Zenvalin\F\S")
+                       Assert.Equal({"y.txt"}, Texts(grid, "FileName"))
 
                        Click(w, VNode(w, "Zenvalin\F"))
                        w.新しいタブで開く.PerformClick()
@@ -68,14 +73,14 @@ Public Class VirtualPaneTests
                        Dim plainFile As DragEventArgs = DragOnto(top, New DataObject(DataFormats.FileDrop, {Path.Combine(root, "a.txt")}))
                        Raise(w, "V_TreeView_DragOver", plainFile, w.V_TreeView)
                        Assert.Equal(DragDropEffects.None, plainFile.Effect)
+                       ' Mono delivers the drop all the same; the file is passed over, with no error.
+                       Dialogs(Sub() Raise(w, "V_TreeView_DragDrop", plainFile, w.V_TreeView))
                        Dim folder As DragEventArgs = DragOnto(top, New DataObject(DataFormats.FileDrop, {Path.Combine(root, "t")}))
                        Raise(w, "V_TreeView_DragOver", folder, w.V_TreeView)
                        Assert.Equal(DragDropEffects.Copy, folder.Effect)
-                       NextSecond()
                        Raise(w, "V_TreeView_DragDrop", folder, w.V_TreeView)
                        Assert.Equal("Zenvalin\t\u", VNode(w, "Zenvalin\t\u").FullPath)
 
-                       NextSecond()
                        Dim node As New DataObject(RealNode(w, root))
                        Raise(w, "V_TreeView_DragDrop", DragOnto(w.V_TreeView.Nodes(0), node), w.V_TreeView)
                        Dim name As String = Path.GetFileName(root)
@@ -85,7 +90,6 @@ Public Class VirtualPaneTests
                        Assert.Equal(1, Column("select * from [FileList] where [FileName] = 'a.txt' and [FolderID] = '" & VNode(w, "Zenvalin\" & name).Tag.ToString & "'", "ID").Count)
 
                        ' The same node again is stored as name(1), with paths of its own.
-                       NextSecond()
                        Raise(w, "V_TreeView_DragDrop", DragOnto(w.V_TreeView.Nodes(0), node), w.V_TreeView)
                        Assert.Equal({"Zenvalin\" & name & "(1)\t\u"}, Column("select * from [FolderList] where [FolderName] = 'u' and [FolderPath] like '%(1)%'", "FolderPath"))
                        Assert.Equal(name & "(1)", w.V_TreeView.SelectedNode.Text)
@@ -96,7 +100,6 @@ Public Class VirtualPaneTests
     Public Sub AddingFoldersNumbersTheNewNames()
         WithWindow(Sub(w)
                        w.フォルダ追加1.PerformClick()
-                       NextSecond()
                        w.フォルダの追加ToolStripMenuItem.PerformClick()
                        Assert.Equal({"新規フォルダ", "新規フォルダ(2)"}, Column("select * from [FolderList] where [ParentsFolder] = '' order by [FolderName]", "FolderName"))
                        Assert.Equal("Zenvalin\新規フォルダ(2)", VNode(w, "Zenvalin\新規フォルダ(2)").FullPath)
