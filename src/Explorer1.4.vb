@@ -383,8 +383,8 @@ Partial Public Class Explorer1
             load_flg = True
             p.Dispose()
         Catch ex As Exception
-            ' A folder that cannot be listed, such as the root, leaves the tree selections and the
-            ' dialog as they were before the listing.
+            ' After a folder that cannot be listed, such as the root, tree selections list again and
+            ' the dialog is closed.
             load_flg = True
             If p IsNot Nothing Then p.Dispose()
         End Try
