@@ -14,7 +14,13 @@ Partial Public Class Explorer1
         Dim ID As String
         Dim Directorys As New ArrayList
 
-        Directorys.AddRange(Directory.GetDirectories(GetPathFromNode(tarnode), "*", SearchOption.AllDirectories))
+        ' A folder that cannot be read is reported, and nothing is registered.
+        Try
+            Directorys.AddRange(Directory.GetDirectories(GetPathFromNode(tarnode), "*", SearchOption.AllDirectories))
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End Try
         Dim path As String
         path = GetPathFromNode(tarnode)
 

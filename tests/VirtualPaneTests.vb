@@ -93,6 +93,12 @@ Public Class VirtualPaneTests
                        Raise(w, "V_TreeView_DragDrop", DragOnto(w.V_TreeView.Nodes(0), node), w.V_TreeView)
                        Assert.Equal({"Zenvalin\" & name & "(1)\t\u"}, Column("select * from [FolderList] where [FolderName] = 'u' and [FolderPath] like '%(1)%'", "FolderPath"))
                        Assert.Equal(name & "(1)", w.V_TreeView.SelectedNode.Text)
+
+                       ' A node whose folder is gone since the tree listed it is reported.
+                       Dim gone As New DataObject(RealNode(w, Path.Combine(root, "d")))
+                       Directory.Delete(Path.Combine(root, "d"), True)
+                       Dim said As List(Of String) = Dialogs(Sub() Raise(w, "V_TreeView_DragDrop", DragOnto(w.V_TreeView.Nodes(0), gone), w.V_TreeView), Answer(DialogResult.OK))
+                       Assert.Contains(Path.Combine(root, "d"), said(0))
                    End Sub)
     End Sub
 
