@@ -281,8 +281,8 @@ Partial Public Class Explorer1
     Private Sub RefreshTreeView()
         TreeView.Nodes.Clear()
         Dim root As New TreeNodeEx("マイコンピュータ", "")
-        root.ImageIndex = 7
-        root.SelectedImageIndex = 7
+        root.ImageIndex = TreeIcon.MyComputer
+        root.SelectedImageIndex = TreeIcon.MyComputer
 
         Dim drives As String() = IO.Directory.GetLogicalDrives()
         Dim s As String
@@ -293,23 +293,23 @@ Partial Public Class Explorer1
             ' Drive types not listed here keep the node's default image.
             Select Case info.DriveType
                 Case IO.DriveType.CDRom
-                    root.Nodes(nCur).ImageIndex = 2
-                    root.Nodes(nCur).SelectedImageIndex = 2
+                    root.Nodes(nCur).ImageIndex = TreeIcon.CDROM
+                    root.Nodes(nCur).SelectedImageIndex = TreeIcon.CDROM
                 Case IO.DriveType.Fixed
-                    root.Nodes(nCur).ImageIndex = 4
-                    root.Nodes(nCur).SelectedImageIndex = 4
+                    root.Nodes(nCur).ImageIndex = TreeIcon.HDD
+                    root.Nodes(nCur).SelectedImageIndex = TreeIcon.HDD
                 Case IO.DriveType.Network
-                    root.Nodes(nCur).ImageIndex = 5
-                    root.Nodes(nCur).SelectedImageIndex = 5
+                    root.Nodes(nCur).ImageIndex = TreeIcon.Network
+                    root.Nodes(nCur).SelectedImageIndex = TreeIcon.Network
                 Case IO.DriveType.NoRootDirectory
-                    root.Nodes(nCur).ImageIndex = 4
-                    root.Nodes(nCur).SelectedImageIndex = 4
+                    root.Nodes(nCur).ImageIndex = TreeIcon.HDD
+                    root.Nodes(nCur).SelectedImageIndex = TreeIcon.HDD
                 Case IO.DriveType.Ram
-                    root.Nodes(nCur).ImageIndex = 4
-                    root.Nodes(nCur).SelectedImageIndex = 4
+                    root.Nodes(nCur).ImageIndex = TreeIcon.HDD
+                    root.Nodes(nCur).SelectedImageIndex = TreeIcon.HDD
                 Case IO.DriveType.Removable
-                    root.Nodes(nCur).ImageIndex = 3
-                    root.Nodes(nCur).SelectedImageIndex = 3
+                    root.Nodes(nCur).ImageIndex = TreeIcon.FDD
+                    root.Nodes(nCur).SelectedImageIndex = TreeIcon.FDD
             End Select
         Next
 

@@ -2,10 +2,10 @@ Public Class 検索
     Public _SFiled As String
     Public _SFileName() As String 'ファイル名
     ''' <summary>
-    ''' 3 means subfolders are included. It is set to 2 only when the box is unchecked and is never
-    ''' set back on the same instance.
+    ''' Subfolders are included unless the box is unchecked; it is never set back on the same
+    ''' instance.
     ''' </summary>
-    Public _Subfolder As Integer = 3
+    Public _Subfolder As Integer = FileIO.SearchOption.SearchAllSubDirectories
     Public _InText As String
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
@@ -16,7 +16,7 @@ Public Class 検索
             _SFiled = 検索場所.Text
             _InText = 検索文字.Text
             If Not サブフォルダ.Checked Then
-                _Subfolder = 2
+                _Subfolder = FileIO.SearchOption.SearchTopLevelOnly
             End If
         Else
             MessageBox.Show("必須入力です", "警告", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
