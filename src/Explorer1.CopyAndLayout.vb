@@ -314,7 +314,6 @@ Partial Public Class Explorer1
         If clickNode IsNot Nothing Then
             currnode = clickNode
         End If
-        Dim grid As Object = V_TabControl.SelectedTab.Controls(0)
         V_FileList(currnode.Text, currnode.Tag)
         load_flg = True
     End Sub
@@ -382,7 +381,7 @@ Partial Public Class Explorer1
             For Each Img As String In cls.V_TabList
                 ExpPath = Img
                 newnode = SelectNode(ExpPath, V_TreeView)
-                Dim grid As LboxGrid = Load_Add_List(V_TabControl, newnode.Text, "", newnode.Tag, True)
+                Load_Add_List(V_TabControl, newnode.Text, "", newnode.Tag, True)
                 V_FileList(newnode.Text, newnode.Tag)
                 ' V_Redisplay reads this path to find the tab's node.
                 V_TabControl.SelectedTab.ToolTipText = newnode.FullPath

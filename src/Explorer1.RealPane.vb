@@ -376,7 +376,7 @@ Partial Public Class Explorer1
 
                 Dim file_info As New System.IO.FileInfo(f)
                 obj.SetColumnText(i, "Size", file_info.Length.ToString + " バイト")
-                obj.SetColumnText(i, "Extention", (System.IO.Path.GetExtension(f).ToString))
+                obj.SetColumnText(i, "Extention", System.IO.Path.GetExtension(f))
                 obj.SetColumnText(i, "UpDate", System.IO.File.GetLastWriteTime(f).ToString)
                 i = i + 1
             Next f
@@ -523,7 +523,6 @@ Partial Public Class Explorer1
         If db.Connect() = True Then
             Dim Queue As String = ""
             Dim _grid As lightbox.LboxGrid = TabControl.SelectedTab.Controls(0)
-            Dim V_grid As lightbox.LboxGrid = V_TabControl.SelectedTab.Controls(0)
             Dim row As DataGridViewRow
             For Each row In _grid.SelectedRows
                 If row.Cells("Extention").Value.ToString <> "<DIR>" Then
@@ -550,7 +549,6 @@ Partial Public Class Explorer1
         db.Connect()
         Dim Queue As String = ""
         Dim _grid As lightbox.LboxGrid = TabControl.SelectedTab.Controls(0)
-        Dim V_grid As lightbox.LboxGrid = V_TabControl.SelectedTab.Controls(0)
         Dim row As DataGridViewRow
         ' The index restarts at 0 for each "register all" batch.
         index = 0
@@ -590,8 +588,6 @@ Partial Public Class Explorer1
             name = ary(ary.Length - 1)
             name = FolderReName(name, Node.Tag)
             Dim Query As String
-            Query = "select * from " & ss3(Table.Folder) & " where "
-            name = FolderReName(name, Node.Tag)
             Query = "insert into " & ss3(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & ss2(name) & "," & ss2(Node.Tag) & "," & ss2(nodeID) & ", " & ss2(Node.FullPath & "\" & name) & ")"
 
             db.Execute(Query)

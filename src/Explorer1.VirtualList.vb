@@ -71,8 +71,8 @@ Partial Public Class Explorer1
                     ' already set by then, so the row stays and the catch only marks it as
                     ' missing.
                     file_info = New System.IO.FileInfo(db.GetValue("FileAddress"))
-                    grid.SetColumnText(i, "Size", CStr(file_info.Length() & " バイト"))
-                    grid.SetColumnText(i, "Extention", Path.GetExtension(db.GetValue("FileAddress")).ToString)
+                    grid.SetColumnText(i, "Size", file_info.Length & " バイト")
+                    grid.SetColumnText(i, "Extention", Path.GetExtension(db.GetValue("FileAddress")))
                     grid.SetColumnText(i, "UpDate", File.GetLastWriteTime(db.GetValue("FileAddress")).ToString)
 
                 Catch ex As Exception
@@ -596,8 +596,6 @@ Partial Public Class Explorer1
             Else
                 PTrnodepath = Nothing
             End If
-            Dim grid As lightbox.LboxGrid = V_TabControl.SelectedTab.Controls(0)
-
             ' After moving up, the root lists top-level folders. Tab text is set only here because
             ' V_FileList sets it in the other branch.
             If V_TreeView.SelectedNode.Parent Is Nothing Then

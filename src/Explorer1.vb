@@ -124,7 +124,6 @@ Partial Public Class Explorer1
         Dim blnRet As Boolean
         blnRet = False
         Dim Dbcatalog As ADOX.Catalog
-        Dim Dbtable As ADOX.Table
         Dim db As DbAccess = Nothing
         Dim strCnnctAccessDB As String = _
             "Provider=Microsoft.Jet.OLEDB.4.0;" & _
@@ -137,11 +136,7 @@ Partial Public Class Explorer1
             Dbcatalog = New ADOX.Catalog
             Dbcatalog.Create(strCnnctAccessDB)
 
-            'テーブル定義を呼び出す
-            Dim strTableName As String = "FileList" 'ファイル指定
-
             'テーブル作成
-            Dbtable = New ADOX.Table
             Dim strSql As String
             strSql = "create table [FileList] ([FileName] VARCHAR(50),[FileAddress] VARCHAR(150),[FolderID] VARCHAR(50),[Explanation] VARCHAR(90),[ID] COUNTER,primary key([ID]))"
             db = New DbAccess(PistrMakPath)
@@ -166,7 +161,7 @@ Partial Public Class Explorer1
 
         'ADOXオブジェクト開放
         Dbcatalog = Nothing
-        Return (blnRet)
+        Return blnRet
 
     End Function
 
@@ -209,7 +204,6 @@ Partial Public Class Explorer1
     Private Sub AddSubNode(ByVal id As String, ByRef tlv As TreeNodeEx)
 
         Dim db As New DbAccess(dbpath)
-        Dim ttn As TreeNodeEx
         Dim idx As Integer
         db.Connect()
         ' Single quotes are doubled so that an id containing ' stays inside the SQL string
@@ -352,8 +346,6 @@ Partial Public Class Explorer1
         lboxG.Columns.Item("FID").Visible = False
 
         lboxG.Columns.Item("FilePath").Visible = False
-
-        Dim n As Object = Load_Tabcontrol.TabPages.Item(name).Controls(0)
 
         ' Virtual grids allow renaming in FileName and accept drops. Drive grids keep FileName
         ' read-only.
@@ -509,7 +501,6 @@ Partial Public Class Explorer1
         End If
         V_TreeView.SelectedNode = e.Node
         V_nodeclick = False
-        Dim PDiag As ProgressDialog = New ProgressDialog()
 
         ' For the top node the tab caption becomes the node text.
         If e.Node.Parent Is Nothing Then

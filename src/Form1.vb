@@ -55,7 +55,7 @@ Partial Public Class Explorer1
     Private Sub Search_List(ByVal file As System.Collections.ObjectModel.ReadOnlyCollection(Of String))
         Dim grid As LboxGrid = Load_Add_List(Me.TabControl, "検索結果", "", "", False)
         Try
-            load_flg = (False)
+            load_flg = False
             grid.Rows.Clear()
             Me.TabControl.SelectedTab.Text = "検索結果"
             ' No is the index of the row just added; this holds only because the grid is cleared
@@ -68,14 +68,14 @@ Partial Public Class Explorer1
                 Dim cfi As New System.IO.FileInfo(str)
                 ' For example, a 1024-byte file shows as "1024 バイト".
                 grid.SetColumnText(No, "Size", cfi.Length.ToString & " バイト")
-                grid.SetColumnText(No, "Extention", System.IO.Path.GetExtension(str).ToString)
+                grid.SetColumnText(No, "Extention", System.IO.Path.GetExtension(str))
                 grid.SetColumnText(No, "UpDate", System.IO.File.GetLastWriteTime(str).ToString)
                 grid.Rows(No).ContextMenuStrip = GridMenuStrip
                 No += 1
             Next
-            load_flg = (True)
+            load_flg = True
         Catch ex As Exception
-            load_flg = (True)
+            load_flg = True
         End Try
 
     End Sub
@@ -98,12 +98,10 @@ Partial Public Class Explorer1
         tv.Focus()
 
         'Begin dragging the node.
-        Dim data As Object = tv.DoDragDrop(e.Item, DragDropEffects.All)
-
         ' DoDragDrop blocks until the drop ends and returns the DragDropEffects that were
         ' performed, not the node. copyNode therefore receives that effect value, which is None if
         ' the drag was cancelled.
-        copyNode = data
+        copyNode = tv.DoDragDrop(e.Item, DragDropEffects.All)
 
     End Sub
 
@@ -189,7 +187,6 @@ Partial Public Class Explorer1
         db.Connect()
         Dim sql As String = ""
         Dim grid As LboxGrid = CType(Me.TabControl.SelectedTab.Controls.Item(0), LboxGrid)
-        Dim V_grid As LboxGrid = CType(Me.V_TabControl.SelectedTab.Controls.Item(0), LboxGrid)
         For Each d As DataGridViewRow In grid.SelectedRows
             If grid.GetColumnText(d.Index, "Extention") <> "<DIR>" Then
                 sql = "insert into " & ss3(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & _

@@ -124,7 +124,6 @@ Public Class 外部アプリ一覧
 
 
     Private Sub AppliList_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles AppliList.SelectionChanged
-        Dim gridrows As Object = Me.AppliList.SelectedRows
     End Sub
 
     Private Sub AppliList_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles AppliList.CellMouseClick

@@ -10,7 +10,7 @@ Public Class 検索
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         ' Only the file name is required. Folder and text may be empty.
-        If Not Trim(ファイル名.Text) = "" And Not Trim(ファイル名.Text) = "" Then
+        If Not Trim(ファイル名.Text) = "" Then
             ' Parts are not trimmed, so "a, b" yields "a" and " b".
             _SFileName = ファイル名.Text.Split(","c)
             _SFiled = 検索場所.Text

@@ -20,8 +20,4 @@ Namespace Global.ADOX
 
     End Class
 
-    ' MDB_CRTDATABASE makes one and uses none of its members.
-    Public Class Table
-    End Class
-
 End Namespace
