@@ -83,7 +83,7 @@ Partial Public Class Explorer1
         Dim get_F() As String = Directory.GetFiles(FolderPath, "*", SearchOption.TopDirectoryOnly)
         For Each item As String In get_F
 
-            Dim insert_File As String = "insert into " & ss3(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & ss2(System.IO.Path.GetFileName(item)) & "," & ss2(item) & "," & ss2(FolderID) & " )"
+            Dim insert_File As String = "insert into " & Bracketed(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & SingleQuoted(System.IO.Path.GetFileName(item)) & "," & SingleQuoted(item) & "," & SingleQuoted(FolderID) & " )"
             Call db.Execute(insert_File)
 
         Next
@@ -101,14 +101,14 @@ Partial Public Class Explorer1
             target.Text = FolName
             ' FolderPath is the node's FullPath. filecopy finds folders by comparing this column
             ' with FullPath, so both must be built the same way.
-            insert_Folder = "insert into " & ss3(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])" & _
-                          "values(" & ss2(FolName) & ",'" & target.Parent.Tag & "','" & ID & "', " & ss(target.FullPath) & ")"
+            insert_Folder = "insert into " & Bracketed(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])" & _
+                          "values(" & SingleQuoted(FolName) & ",'" & target.Parent.Tag & "','" & ID & "', " & DoubleQuoted(target.FullPath) & ")"
         Else
             ' A top-level folder is stored without ParentsFolder and renamed against an empty
             ' parent ID.
             FolName = FolderReName(FolName, "")
-            insert_Folder = "insert into " & ss3(Table.Folder) & " ([FolderName],[FolderID],[FolderPath])" & _
-                           "values(" & ss2(FolName) & ",'" & ID & "', " & ss(target.FullPath) & ")"
+            insert_Folder = "insert into " & Bracketed(Table.Folder) & " ([FolderName],[FolderID],[FolderPath])" & _
+                           "values(" & SingleQuoted(FolName) & ",'" & ID & "', " & DoubleQuoted(target.FullPath) & ")"
         End If
         Call db.Execute(insert_Folder)
     End Sub
@@ -216,20 +216,20 @@ Partial Public Class Explorer1
                     Next
                 Else
 
-                    Dim CheckLine, CopyPath As String
-                    CheckLine = item.Cells("FilePath").Value.ToString
+                    Dim SourcePath, CopyPath As String
+                    SourcePath = item.Cells("FilePath").Value.ToString
                     CopyPath = GetPathFromNode(TreeView.SelectedNode) & "\" & item.Cells("FileName").Value.ToString
                     ' A name without an extension gets the source file's extension. For example,
                     ' FileName "report" from "D:\in\report.pdf" gives "C:\dest\report.pdf".
                     If System.IO.Path.HasExtension(CopyPath) = False Then
-                        CopyPath = CopyPath & System.IO.Path.GetExtension(CheckLine)
+                        CopyPath = CopyPath & System.IO.Path.GetExtension(SourcePath)
                     End If
                     ' Existing destination files are never overwritten. Copy errors go only to the
                     ' console and the loop continues.
                     If IO.File.Exists(CopyPath) = False Then
                         Try
 
-                            IO.File.Copy(CheckLine, CopyPath)
+                            IO.File.Copy(SourcePath, CopyPath)
                         Catch ex As Exception
                             Console.WriteLine(ex.Message)
                         End Try
@@ -256,27 +256,27 @@ Partial Public Class Explorer1
         Dim sql_F As String
         ' The folder is matched by FolderPath, so only virtual nodes whose FullPath still equals
         ' the stored path are found.
-        sql_Folder = "select * from " & ss3(Table.Folder) & " where FolderPath = " & ss2(path)
+        sql_Folder = "select * from " & Bracketed(Table.Folder) & " where FolderPath = " & SingleQuoted(path)
         db.Connect()
         db.QueryAndRead(sql_Folder)
         Dim Fol_ID As String
         Fol_ID = db.GetValue("FolderID").ToString
-        sql_F = "select * from " & ss3(Table.File) & " where FolderID = " & ss2(Fol_ID)
+        sql_F = "select * from " & Bracketed(Table.File) & " where FolderID = " & SingleQuoted(Fol_ID)
         db.Query(sql_F)
         While db.Read
-            Dim CheckLine As String
-            CheckLine = db.GetValue("FileAddress").ToString
+            Dim SourcePath As String
+            SourcePath = db.GetValue("FileAddress").ToString
 
             Dim DestPath As String
             DestPath = copypath & "\" & db.GetValue("FileName")
             ' Same extension rule as the single-file copy. Existing files are skipped and copy
             ' errors are dropped silently.
             If System.IO.Path.HasExtension(DestPath) = False Then
-                DestPath = DestPath & System.IO.Path.GetExtension(CheckLine)
+                DestPath = DestPath & System.IO.Path.GetExtension(SourcePath)
             End If
             If IO.File.Exists(DestPath) = False Then
                 Try
-                    IO.File.Copy(CheckLine, DestPath)
+                    IO.File.Copy(SourcePath, DestPath)
                 Catch ex As Exception
                 End Try
             End If
@@ -305,8 +305,8 @@ Partial Public Class Explorer1
         V_RefreshTreeView()
         load_flg = False
         '展開ノードを展開する
-        For Each Img As String In OLD_ExpandNode
-            SelectNode(Img, V_TreeView).Expand()
+        For Each item As String In OLD_ExpandNode
+            SelectNode(item, V_TreeView).Expand()
         Next
         Dim currnode As TreeNodeEx
         ' Tabs keep their virtual tree path in ToolTipText. clickNode, when given, overrides it.
@@ -347,8 +347,8 @@ Partial Public Class Explorer1
                 SelectNode(ExpPath, V_TreeView).Expand()
             Next
 
-            For Each Img As String In cls.TabList
-                ExpPath = Img
+            For Each item As String In cls.TabList
+                ExpPath = item
                 ' A saved real tab is a tree path. One whose node is not in the tree, or whose folder
                 ' no longer exists, opens on the first root node instead. New_F_list leaves load_flg
                 ' True, so it is set False again before each lookup selects the node.
@@ -378,8 +378,8 @@ Partial Public Class Explorer1
             Catch ex As Exception
                 TabControl.SelectedIndex = 0
             End Try
-            For Each Img As String In cls.V_TabList
-                ExpPath = Img
+            For Each item As String In cls.V_TabList
+                ExpPath = item
                 newnode = SelectNode(ExpPath, V_TreeView)
                 Load_Add_List(V_TabControl, newnode.Text, "", newnode.Tag, True)
                 V_FileList(newnode.Text, newnode.Tag)
@@ -600,7 +600,7 @@ Partial Public Class Explorer1
             Try
                 ' Each selected row starts its own process. A failure is shown and the remaining
                 ' rows are still tried.
-                Diagnostics.Process.Start(NowContext.Tag, ss(item.Cells("FilePath").Value.ToString))
+                Diagnostics.Process.Start(NowContext.Tag, DoubleQuoted(item.Cells("FilePath").Value.ToString))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             End Try

@@ -160,18 +160,18 @@ Partial Public Class Explorer1
             End If
         Next
 
-        Dim msg As String
+        Dim sql As String
         Dim s As String
         ' The last path part is swapped for the new label. For example, "Top\A\B" renamed to "C"
         ' gives "Top\A\C".
         s = e.Node.FullPath()
-        Dim del As String() = s.Split("\")
-        newPath = String.Join("\", del, 0, del.Length - 1)
+        Dim parts As String() = s.Split("\")
+        newPath = String.Join("\", parts, 0, parts.Length - 1)
         newPath = newPath & "\" & Trim(e.Label)
-        msg = "update " & ss3(Table.Folder) & " set " & "[FolderName] = " & ss2(Trim(e.Label)) & ",[FolderPath] = " & ss2(newPath) & " where [FolderID] = " & ss2(e.Node.Tag)
+        sql = "update " & Bracketed(Table.Folder) & " set " & "[FolderName] = " & SingleQuoted(Trim(e.Label)) & ",[FolderPath] = " & SingleQuoted(newPath) & " where [FolderID] = " & SingleQuoted(e.Node.Tag)
 
         db.Connect()
-        db.Execute(msg)
+        db.Execute(sql)
         db.Close()
 
         ' The tree is reloaded from the database first, so each descendant's FullPath already
@@ -184,9 +184,9 @@ Partial Public Class Explorer1
         NewNode = SelectNode(newPath, V_TreeView)
         Dim n2 As TreeNode
         For Each n2 In GetAllNodes(NewNode.Nodes)
-            msg = "update " & ss3(Table.Folder) & " set " & "[FolderPath] = " & ss2(n2.FullPath) & " where [FolderID] = " & ss2(n2.Tag)
+            sql = "update " & Bracketed(Table.Folder) & " set " & "[FolderPath] = " & SingleQuoted(n2.FullPath) & " where [FolderID] = " & SingleQuoted(n2.Tag)
             db.Connect()
-            db.Execute(msg)
+            db.Execute(sql)
             db.Close()
         Next
         V_FileList(NewNode.Text, NewNode.Tag)
@@ -479,10 +479,10 @@ Partial Public Class Explorer1
         load_flg = False
         Dim _grid As lightbox.LboxGrid = TabControl.SelectedTab.Controls(0)
         If _grid.GetColumnText(e.RowIndex, "Extention") = "<DIR>" Then
-            Dim aa As TreeNode = SelectNode(_selectNodePath & "\" & _grid.GetColumnText(e.RowIndex, "FileName"), TreeView)
-            _selectNode = aa
-            _selectNodePath = aa.FullPath
-            _selectNodeP_Path = aa.Parent.FullPath
+            Dim node As TreeNode = SelectNode(_selectNodePath & "\" & _grid.GetColumnText(e.RowIndex, "FileName"), TreeView)
+            _selectNode = node
+            _selectNodePath = node.FullPath
+            _selectNodeP_Path = node.Parent.FullPath
             TabControl.SelectedTab.ToolTipText = TreeView.SelectedNode.FullPath
             New_F_list(_grid, _grid.GetColumnText(e.RowIndex, "FilePath"), _grid.GetColumnText(e.RowIndex, "FileName"))
         Else
@@ -529,7 +529,7 @@ Partial Public Class Explorer1
                     ' Each file row goes into the virtual folder shown in the selected virtual
                     ' tab, whose Tag is that folder's ID. Folder rows are registered recursively
                     ' with their whole tree.
-                    Queue = "insert into " & ss3(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & ss2(_grid.GetColumnText(row.Index, "FileName")) & "," & ss2(_grid.GetColumnText(row.Index, "FilePath")) & "," & ss2(V_TabControl.SelectedTab.Tag) & ")"
+                    Queue = "insert into " & Bracketed(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & SingleQuoted(_grid.GetColumnText(row.Index, "FileName")) & "," & SingleQuoted(_grid.GetColumnText(row.Index, "FilePath")) & "," & SingleQuoted(V_TabControl.SelectedTab.Tag) & ")"
                     db.Execute(Queue)
                     Console.WriteLine(Queue)
                 Else
@@ -554,7 +554,7 @@ Partial Public Class Explorer1
         index = 0
         For Each row In _grid.Rows
             If row.Cells("Extention").Value.ToString <> "<DIR>" Then
-                Queue = "insert into " & ss3(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & ss2(_grid.GetColumnText(row.Index, "FileName")) & "," & ss2(_grid.GetColumnText(row.Index, "FilePath")) & "," & ss2(V_TabControl.SelectedTab.Tag) & ")"
+                Queue = "insert into " & Bracketed(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & SingleQuoted(_grid.GetColumnText(row.Index, "FileName")) & "," & SingleQuoted(_grid.GetColumnText(row.Index, "FilePath")) & "," & SingleQuoted(V_TabControl.SelectedTab.Tag) & ")"
                 db.Execute(Queue)
                 Console.WriteLine(Queue)
             Else
@@ -588,7 +588,7 @@ Partial Public Class Explorer1
             name = ary(ary.Length - 1)
             name = FolderReName(name, Node.Tag)
             Dim Query As String
-            Query = "insert into " & ss3(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & ss2(name) & "," & ss2(Node.Tag) & "," & ss2(nodeID) & ", " & ss2(Node.FullPath & "\" & name) & ")"
+            Query = "insert into " & Bracketed(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & SingleQuoted(name) & "," & SingleQuoted(Node.Tag) & "," & SingleQuoted(nodeID) & ", " & SingleQuoted(Node.FullPath & "\" & name) & ")"
 
             db.Execute(Query)
             DB_insert_File(folderpath, nodeID)
@@ -608,7 +608,7 @@ Partial Public Class Explorer1
         Dim s As String
         Dim i As Integer
         Dim name As String
-        Dim path As String
+        Dim Query As String
         ' The child ID is the parent ID, "-" and the running index. For example, parent "X0" with
         ' index 1 gives "X0-1"; the "-" keeps it apart from parent "X01"'s children.
         Dim nodeID = ParID & "-" & index
@@ -617,9 +617,9 @@ Partial Public Class Explorer1
         name = ary(ary.Length - 1)
         ' Only the top folder goes through FolderReName. Subfolder names are stored as the file
         ' system gives them, under a parent that was just created.
-        path = "insert into " & ss3(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & ss2(name) & "," & ss2(ParID) & "," & ss2(nodeID) & ", " & ss2(ParPath & "\" & name) & ")"
+        Query = "insert into " & Bracketed(Table.Folder) & " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & SingleQuoted(name) & "," & SingleQuoted(ParID) & "," & SingleQuoted(nodeID) & ", " & SingleQuoted(ParPath & "\" & name) & ")"
         DB_insert_File(folderpath, nodeID)
-        db.Execute(path)
+        db.Execute(Query)
 
         For Each s In list
             SubFolderRegistration(s, nodeID, ParPath & "\" & name)

@@ -26,7 +26,7 @@ Partial Public Class Explorer1
         ' continue at i and SetColumnText(i, ...) addresses the row AddRow just added.
         i = V_FolderList(Tag, grid, i)
 
-        Dim sql As String = "select count(*) as countrow from " & ss3(Table.File) & " where FolderID = " & ss(Tag)
+        Dim sql As String = "select count(*) as countrow from " & Bracketed(Table.File) & " where FolderID = " & DoubleQuoted(Tag)
         Dim num As Integer
         db.Connect()
         db.QueryAndRead(sql)
@@ -47,7 +47,7 @@ Partial Public Class Explorer1
                 prg.Show(Me)    'キャンセル
             End If
 
-            sql = "select * from " & ss3(Table.File) & " where FolderID = " & ss(Tag)
+            sql = "select * from " & Bracketed(Table.File) & " where FolderID = " & DoubleQuoted(Tag)
             db.Query(sql)
             V_TabControl.SelectedTab.Text = text
             V_TabControl.SelectedTab.Tag = Tag
@@ -115,9 +115,9 @@ Partial Public Class Explorer1
         ' listed. FdID is not used in that case.
         If PFOLD Then
             grid.Rows.Clear()
-            sql = "select * from " & ss3(Table.Folder) & " where [ParentsFolder]  = ''"
+            sql = "select * from " & Bracketed(Table.Folder) & " where [ParentsFolder]  = ''"
         Else
-            sql = "select * from " & ss3(Table.Folder) & " where [ParentsFolder] = " & ss2(FdID)
+            sql = "select * from " & Bracketed(Table.Folder) & " where [ParentsFolder] = " & SingleQuoted(FdID)
         End If
         db.Query(sql)
         While db.Read()
@@ -212,8 +212,8 @@ Partial Public Class Explorer1
 
         db.Connect()
         For Each item As DataGridViewRow In grid.SelectedRows
-            ' FID goes into the statement unquoted, unlike folder IDs, which pass through ss2.
-            del_source = "delete from " & ss3(Table.File) & " where [ID] = " & grid.GetColumnText(item.Index, "FID")
+            ' FID goes into the statement unquoted, unlike folder IDs, which pass through SingleQuoted.
+            del_source = "delete from " & Bracketed(Table.File) & " where [ID] = " & grid.GetColumnText(item.Index, "FID")
             Console.WriteLine(del_source)
             db.Execute(del_source)
         Next
@@ -235,20 +235,20 @@ Partial Public Class Explorer1
 
         Dim num As Integer = 0
         'フォルダ内の要素削除
-        del_source = "select [FolderID] from " & ss3(Table.Folder) & " where [FolderPath] = " & ss(folpath) & " or  [FolderPath] like " & ss(folpath & "\%")
+        del_source = "select [FolderID] from " & Bracketed(Table.Folder) & " where [FolderPath] = " & DoubleQuoted(folpath) & " or  [FolderPath] like " & DoubleQuoted(folpath & "\%")
         ' pdb keeps this reader open through the loop, so the deletes go through the separate db
         ' connection.
         pdb.Query(del_source)
         While (pdb.Read())
             ' File rows are removed per folder ID before the folder rows, because the IDs are read
             ' from the folder rows that the next statement deletes.
-            del_source = "delete from " & ss3(Table.File) & " where [FolderID] = " & ss2(pdb.GetValue("FolderID"))
+            del_source = "delete from " & Bracketed(Table.File) & " where [FolderID] = " & SingleQuoted(pdb.GetValue("FolderID"))
             db.Execute(del_source)
             num += 1
         End While
         'フォルダ削除
-        del_source = "delete from " & ss3(Table.Folder) & " where [FolderPath] Like " & ss2(folpath & "\%")
-        del_source = del_source & " OR [FolderPath] = " & ss2(folpath)
+        del_source = "delete from " & Bracketed(Table.Folder) & " where [FolderPath] Like " & SingleQuoted(folpath & "\%")
+        del_source = del_source & " OR [FolderPath] = " & SingleQuoted(folpath)
         db.Execute(del_source)
         db.Close()
         pdb.Close()
@@ -261,7 +261,7 @@ Partial Public Class Explorer1
         Dim del_source As String
 
         db.Connect()
-        del_source = "delete from " & ss3(Table.File) & " where [ID] = " & FID
+        del_source = "delete from " & Bracketed(Table.File) & " where [ID] = " & FID
         db.Execute(del_source)
         db.Close()
 
@@ -346,30 +346,30 @@ Partial Public Class Explorer1
         If V_TreeView.SelectedNode.Parent IsNot Nothing Then
             '選択中のフォルダが親フォルダでない場合
             sql = "select [FolderPath] from " & _
-                ss3(Table.Folder) & _
+                Bracketed(Table.Folder) & _
                 " where [FolderID] = " & _
-                ss2(V_TabControl.SelectedTab.Tag)
+                SingleQuoted(V_TabControl.SelectedTab.Tag)
 
             db.QueryAndRead(sql)
             sql = "insert into " & _
-                ss3(Table.Folder) & _
+                Bracketed(Table.Folder) & _
                 " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & _
-                ss2(FolderName) & ",'" & _
+                SingleQuoted(FolderName) & ",'" & _
                 V_TabControl.SelectedTab.Tag & "','" & _
                 FID & "', " & _
-                ss2(db.GetValue("FolderPath") & "\" & FolderName) & _
+                SingleQuoted(db.GetValue("FolderPath") & "\" & FolderName) & _
                 ")"
         Else
             ' Top-level folders get an empty ParentsFolder, which is what V_FolderList looks for
             ' with PFOLD, and a path under the set's TopName, the root node's text.
             sql = "insert into " & _
-                ss3(Table.Folder) & _
+                Bracketed(Table.Folder) & _
                 " ([FolderName],[ParentsFolder],[FolderID],[FolderPath])values(" & _
-                ss2(FolderName) & _
+                SingleQuoted(FolderName) & _
                 ",'','" & _
                 FID & _
                 "', " & _
-                ss2(Table.TopName & "\" & FolderName) & _
+                SingleQuoted(Table.TopName & "\" & FolderName) & _
                 ")"
         End If
         db.Execute(sql)
@@ -433,19 +433,19 @@ Partial Public Class Explorer1
             V_TabControl.SelectedTab.ToolTipText = TrNodepath
         End If
     End Sub
-    Private Function ss(ByVal str As String) As String
+    Private Function DoubleQuoted(ByVal str As String) As String
         ' Wraps in double quotes and doubles any double quote inside.
         Dim ctr = """" & Replace(str, """", """""") & """"
         Return ctr
     End Function
     'シングルコーテーション囲み
-    Private Function ss2(ByVal str As String) As String
+    Private Function SingleQuoted(ByVal str As String) As String
         ' Wraps in single quotes and doubles any single quote inside, e.g. a'b becomes 'a''b'.
         Dim ctr = "'" & Replace(str, "'", "''") & "'"
         Return ctr
     End Function
     'ブレス
-    Private Function ss3(ByVal str As String) As String
+    Private Function Bracketed(ByVal str As String) As String
         ' Wraps a table name in square brackets.
         Dim ctr = "[" & str & "]"
         Return ctr
@@ -520,12 +520,12 @@ Partial Public Class Explorer1
                 Dim sql As String
 
                 ' フォルダ名の変更
-                sql = "update " & ss3(Table.Folder) & _
+                sql = "update " & Bracketed(Table.Folder) & _
                       " set [FolderName] = " & _
-                       ss2(tempgrid.GetColumnText(e.RowIndex, "FileName")) & "," & _
-                      "[FolderPath] = " & ss2(folname) & _
+                       SingleQuoted(tempgrid.GetColumnText(e.RowIndex, "FileName")) & "," & _
+                      "[FolderPath] = " & SingleQuoted(folname) & _
                       " where [FolderID] = " & _
-                      ss2(tempgrid.GetColumnText(e.RowIndex, "FID"))
+                      SingleQuoted(tempgrid.GetColumnText(e.RowIndex, "FID"))
 
                 db.Connect()
                 db.Execute(sql)
@@ -547,11 +547,11 @@ Partial Public Class Explorer1
                 ' The node is looked up by the new path, so the tree is refreshed first. Each
                 ' descendant's FolderPath is then set to its node's FullPath.
                 For Each nodess As TreeNode In GetAllNodes(node.Nodes)
-                    sql = "update " & ss3(Table.Folder) & _
+                    sql = "update " & Bracketed(Table.Folder) & _
                           " set [FolderPath] = " & _
-                          ss2(nodess.FullPath) & _
+                          SingleQuoted(nodess.FullPath) & _
                           " where [FolderID] = " & _
-                          ss2(nodess.Tag)
+                          SingleQuoted(nodess.Tag)
                     db.Execute(sql)
                 Next
 
@@ -567,9 +567,9 @@ Partial Public Class Explorer1
                 Dim sqlstr As String
                 ' Only the display name changes. FileAddress and the file on disk stay as they
                 ' are.
-                sqlstr = "update " & ss3(Table.File) & _
+                sqlstr = "update " & Bracketed(Table.File) & _
                          " set [FileName] = " & _
-                          ss2(tempgrid.GetColumnText(e.RowIndex, "FileName")) & _
+                          SingleQuoted(tempgrid.GetColumnText(e.RowIndex, "FileName")) & _
                          " where [ID] = " & tempgrid.GetColumnText(e.RowIndex, "FID")
                 db.Connect()
                 db.Execute(sqlstr)
@@ -663,8 +663,8 @@ Partial Public Class Explorer1
         '*****************************************************************
 
         For Each p As String In fileList
-            Dim sqls() As String = {"insert into ", ss3(Table.File), " ([FileName],[FileAddress],[FolderID]) values ( ", _
-                                    ss2(Path.GetFileName(p)), ",", ss2(p), ",", ss2(folid), " )"}
+            Dim sqls() As String = {"insert into ", Bracketed(Table.File), " ([FileName],[FileAddress],[FolderID]) values ( ", _
+                                    SingleQuoted(Path.GetFileName(p)), ",", SingleQuoted(p), ",", SingleQuoted(folid), " )"}
             sql = String.Concat(sqls)
             db.Execute(sql)
         Next

@@ -173,19 +173,19 @@ Partial Public Class Explorer1
         V_TreeView.Nodes.Clear()
 
         db.Connect()
-        db.Query("select * from " & ss3(Table.Folder) & " where ParentsFolder = '' order by FolderID")
+        db.Query("select * from " & Bracketed(Table.Folder) & " where ParentsFolder = '' order by FolderID")
         ' The root node's tag is "", the same value that top-level folders store as their parent.
         Dim ttn As New TreeNodeEx(Table.TopName, "")
         ttn.ImageIndex = 0
         ttn.SelectedImageIndex = 0
         Dim idx As Integer = 0
 
-        ' The shared db reader stays open through this loop. Qnode and AddSubNode therefore open
+        ' The shared db reader stays open through this loop. HasSubFolder and AddSubNode therefore open
         ' their own DbAccess connections.
         While db.Read()
             idx = ttn.Nodes.Add(New TreeNodeEx(db.GetValue("FolderName"), db.GetValue("FolderID")))
             ttn.Nodes(idx).ContextMenuStrip = Me.ContextMenuStrip1
-            If Qnode(db.GetValue("FolderID")) = True Then
+            If HasSubFolder(db.GetValue("FolderID")) = True Then
                 AddSubNode(db.GetValue("FolderID"), ttn.Nodes(idx))
             End If
         End While
@@ -208,12 +208,12 @@ Partial Public Class Explorer1
         db.Connect()
         ' Single quotes are doubled so that an id containing ' stays inside the SQL string
         ' literal.
-        db.Query("select * from " & ss3(Table.Folder) & " where ParentsFolder = '" & Replace(id, "'", "''") & "' order by FolderID")
+        db.Query("select * from " & Bracketed(Table.Folder) & " where ParentsFolder = '" & Replace(id, "'", "''") & "' order by FolderID")
 
         While db.Read()
             idx = tlv.Nodes.Add(New TreeNodeEx(db.GetValue("FolderName"), db.GetValue("FolderID")))
             tlv.Nodes(idx).ContextMenuStrip = Me.ContextMenuStrip1
-            If Qnode(db.GetValue("FolderID")) = True Then
+            If HasSubFolder(db.GetValue("FolderID")) = True Then
                 AddSubNode(db.GetValue("FolderID"), tlv.Nodes(idx))
             End If
         End While
@@ -224,11 +224,11 @@ Partial Public Class Explorer1
     ''' True when at least one folder row names this id as its ParentsFolder, meaning the folder has
     ''' children.
     ''' </summary>
-    Private Function Qnode(ByVal id As String) As Boolean 'フォルダが存在してるかどうか
+    Private Function HasSubFolder(ByVal id As String) As Boolean 'フォルダが存在してるかどうか
         Dim db As New DbAccess(dbpath)
         Dim MR As Boolean
         db.Connect()
-        MR = db.QueryAndRead("select * from " & ss3(Table.Folder) & " where ParentsFolder = '" & Replace(id, "'", "''") & "'")
+        MR = db.QueryAndRead("select * from " & Bracketed(Table.Folder) & " where ParentsFolder = '" & Replace(id, "'", "''") & "'")
         db.Close()
         Return MR
     End Function

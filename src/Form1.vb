@@ -189,9 +189,9 @@ Partial Public Class Explorer1
         Dim grid As LboxGrid = CType(Me.TabControl.SelectedTab.Controls.Item(0), LboxGrid)
         For Each d As DataGridViewRow In grid.SelectedRows
             If grid.GetColumnText(d.Index, "Extention") <> "<DIR>" Then
-                sql = "insert into " & ss3(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & _
-                   ss2(grid.GetColumnText(d.Index, "FileName")) & "," & _
-                   ss2(grid.GetColumnText(d.Index, "FilePath")) & "," & ss2(CStr(V_TabControl.SelectedTab.Tag)) & ")"
+                sql = "insert into " & Bracketed(Table.File) & " ([FileName],[FileAddress],[FolderID]) values ( " & _
+                   SingleQuoted(grid.GetColumnText(d.Index, "FileName")) & "," & _
+                   SingleQuoted(grid.GetColumnText(d.Index, "FilePath")) & "," & SingleQuoted(CStr(V_TabControl.SelectedTab.Tag)) & ")"
                 db.Execute(sql)
                 Console.WriteLine(sql)
             Else
@@ -280,7 +280,7 @@ Partial Public Class Explorer1
             End If
             Try
                 ' Quoted, as 外部アプリで開く does, so that a path with spaces stays one argument.
-                System.Diagnostics.Process.Start(CStr(item.Tag), ss(d.Cells("FilePath").Value.ToString))
+                System.Diagnostics.Process.Start(CStr(item.Tag), DoubleQuoted(d.Cells("FilePath").Value.ToString))
             Catch ex As Exception
                 'エラーが発生した場合はメッセージを表示する
                 MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, _
@@ -328,7 +328,7 @@ Partial Public Class Explorer1
     ''' </summary>
     Private Function FolderReName(ByVal oldname As String, ByVal ParentsID As String) As String
 
-        Dim sql As String = "select *  from " & ss3(Table.Folder) & " where [ParentsFolder] = " & ss2(ParentsID) & " and [FolderName] = " & ss2(oldname)
+        Dim sql As String = "select *  from " & Bracketed(Table.Folder) & " where [ParentsFolder] = " & SingleQuoted(ParentsID) & " and [FolderName] = " & SingleQuoted(oldname)
 
         If db.QueryAndRead(sql) = False Then
             Return oldname
@@ -338,7 +338,7 @@ Partial Public Class Explorer1
         Dim ic As Integer = 1
         While s = True
             NewF = oldname & "(" & CStr(ic) & ")"
-            sql = "select *  from  " & ss3(Table.Folder) & " where [ParentsFolder] = " & ss2(ParentsID) & " and [FolderName] = " & ss2(NewF)
+            sql = "select *  from  " & Bracketed(Table.Folder) & " where [ParentsFolder] = " & SingleQuoted(ParentsID) & " and [FolderName] = " & SingleQuoted(NewF)
 
             If db.QueryAndRead(sql) = False Then
                 s = False
