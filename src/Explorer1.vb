@@ -45,8 +45,8 @@ Partial Public Class Explorer1
         Me.Text = "Zenvalin"
 
         'データベースが存在するか調べる
-        Dim MdbRead As Boolean = False
-        Dim ContextRead As Boolean = False
+        Dim MdbCreated As Boolean = False
+        Dim LayoutRestored As Boolean = False
 
         ' The database file is kept next to the executable.
         dbpath = Application.StartupPath
@@ -70,7 +70,7 @@ Partial Public Class Explorer1
             End If
             ' A database created just now has no saved layout, so Form_Reproduction is skipped and
             ' the default tabs open.
-            MdbRead = True
+            MdbCreated = True
         End If
 
         ' Only the Information row with NowTable = 1 chooses the active file and folder tables.
@@ -86,12 +86,12 @@ Partial Public Class Explorer1
             'TopNodeの名前取得
             V_RefreshTreeView()
             RefreshTreeView()
-            If MdbRead = False Then
-                ContextRead = Form_Reproduction(XML_Read())
+            If MdbCreated = False Then
+                LayoutRestored = Form_Reproduction(XML_Read())
             End If
             ' Default layout: one drive tab and one virtual tab opened at the top node. It is used
             ' when the saved layout is skipped or cannot be restored.
-            If ContextRead = False Then
+            If LayoutRestored = False Then
                 Me.Load_Add_List(Me.TabControl, "マイコンピュータ", "")
                 Drive_List(Nothing)
                 Me.TreeView.SelectedNode = SelectNode("マイコンピュータ", TreeView)
