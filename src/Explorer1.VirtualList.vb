@@ -212,7 +212,8 @@ Partial Public Class Explorer1
 
         db.Connect()
         For Each item As DataGridViewRow In grid.SelectedRows
-            ' FID goes into the statement unquoted, unlike folder IDs, which pass through SingleQuoted.
+            ' FID goes into the statement unquoted, unlike folder IDs, which pass through
+            ' SingleQuoted.
             del_source = "delete from " & Bracketed(Table.File) & " where [ID] = " & grid.GetColumnText(item.Index, "FID")
             Console.WriteLine(del_source)
             db.Execute(del_source)

@@ -180,8 +180,8 @@ Partial Public Class Explorer1
         ttn.SelectedImageIndex = 0
         Dim idx As Integer = 0
 
-        ' The shared db reader stays open through this loop. HasSubFolder and AddSubNode therefore open
-        ' their own DbAccess connections.
+        ' The shared db reader stays open through this loop. HasSubFolder and AddSubNode therefore
+        ' open their own DbAccess connections.
         While db.Read()
             idx = ttn.Nodes.Add(New TreeNodeEx(db.GetValue("FolderName"), db.GetValue("FolderID")))
             ttn.Nodes(idx).ContextMenuStrip = Me.ContextMenuStrip1
